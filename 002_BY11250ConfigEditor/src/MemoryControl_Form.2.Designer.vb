@@ -1,0 +1,52 @@
+Partial Class MemoryControl_Form
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents TabControl1_MemoryControl As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage_Flash As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage_EEprom As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage_I2C_Fram As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage_I2C_EEprom As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage_I2C_Clock As System.Windows.Forms.TabPage
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents RichTextBox_FLASH_Device As System.Windows.Forms.RichTextBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents RichTextBox_EEPROM_Device As System.Windows.Forms.RichTextBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents RichTextBox_I2CEE_Device As System.Windows.Forms.RichTextBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents TextBox_FLASH_StartAddress As System.Windows.Forms.TextBox
+    Friend WithEvents Button_FLASH_RangeRead As System.Windows.Forms.Button
+    Friend WithEvents Panel_FLASH_WindowOptions As System.Windows.Forms.Panel
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents RadioButton_FLASH_WindowRelAddress As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButton_FLASH_WindowAbsAddress As System.Windows.Forms.RadioButton
+    Friend WithEvents Panel_FLASH_AddressRange As System.Windows.Forms.Panel
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Panel_FLASH_DeviceCommands As System.Windows.Forms.Panel
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents TextBox_FLASH_EndAddress As System.Windows.Forms.TextBox
+    Friend WithEvents Button_FLASH_RangeWrite As System.Windows.Forms.Button
+    Friend WithEvents Button_FLASH_RangeVerify As System.Windows.Forms.Button
+    Friend WithEvents Button_FLASH_RangeErase As System.Windows.Forms.Button
+    Friend WithEvents Button_FLASH_Exit As System.Windows.Forms.Button
+    Friend WithEvents RadioButton_FLASH_AddressRange_Manual As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButton_FLASH_AddessRange_Auto As System.Windows.Forms.RadioButton
+    Friend WithEvents Button_FLASH_EraseWindow As System.Windows.Forms.Button
+    Friend WithEvents TextBox_FLASH_FillValue As System.Windows.Forms.TextBox
+    Friend WithEvents Button_FLASH_RangeFill As System.Windows.Forms.Button
+    Friend WithEvents Button_FLASH_PMFullRange As System.Windows.Forms.Button
+    Friend WithEvents Button_FLASH_CFFullRange As System.Windows.Forms.Button
+    Friend WithEvents Button_FLASH_UMFullRange As System.Windows.Forms.Button
+    Friend WithEvents Button_EEPROM_DMFullRange As System.Windows.Forms.Button
+    Friend WithEvents Panel_EEPROM_WindowOptions As System.Windows.Forms.Panel
+    Friend WithEvents Button_EEPROM_EraseWindow As System.Windows.Forms.Button
+    Friend WithEvents RadioButton_EEPROM_WindowRelAddress As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButton_EEPROM_WindowAbsAddress As System.Windows.Forms.RadioButton
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents Panel_EEPROM_DeviceCommands As System.Windows.Forms.Panel
+    Friend WithEvents TextBox_EEPROM_FillValue As System.Windows.Forms.TextBox
+    Friend WithEvents Button_EEPROM_RangeFill As System.Windows.Forms.Button
+    Friend WithEvents Button_EEPROM_Exit As System.Windows.Forms.Button
+    Friend WithEvents Button_EEPROM_RangeErase As System.Windows.Forms.Button
+End Class

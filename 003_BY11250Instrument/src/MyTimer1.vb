@@ -1,0 +1,93 @@
+Imports System.Threading
+Imports System.Timers
+''' <summary> A timer control component. </summary>
+Public Class MyTimer1
+    Inherits System.Timers.Timer
+
+    ''' <summary> Flag Elapsed event expired (start to false; set to true after Elapsed event).</summary>
+    Private Shared _ElapsedFlag As Boolean = False
+    ''' <summary> Timer interval value (milliseconds). </summary>
+    Private Shared _IntervalValue As Integer = 50
+
+    ''' <summary> Standard constructor </summary>
+    Public Sub New()
+        ' Do all normal initialization - defining events and initializing state
+        MyBase.New()
+
+        ' Set the interval length to _IntervalValue ms (type double)
+        Me.Interval = _IntervalValue
+        ' Start with the timer stopped
+        MyBase.Enabled = False
+        ' When the timer fires an Elapsed event, run OnTimedEvent
+        AddHandler MyBase.Elapsed, AddressOf OnTimedEvent
+    End Sub
+
+    ''' <summary>
+    ''' OnTimedEvent runs when the timer Elapsed event fires
+    ''' </summary>
+    ''' <param name="source"></param>
+    ''' <param name="e"></param>
+    ''' <remarks></remarks>
+    Private Shared Sub OnTimedEvent(ByVal source As Object, ByVal e As ElapsedEventArgs)
+
+        ' Stop the timer from running more times.
+        source.Stop()
+        ' Set a flag to indicate timer has fired
+        _ElapsedFlag = True
+
+    End Sub
+
+    ''' <summary>
+    ''' Get timer's flag indicating Elapsed event has expired.
+    ''' </summary>
+    ''' <value>True if Elapsed event expired.</value>
+    ''' <returns>True if Elapsed event expired</returns>
+    <System.ComponentModel.Browsable(True), _
+         System.ComponentModel.Description("Elapsed flag indicator")> _
+   ReadOnly Property ElapsedFlag() As Boolean
+        Get
+            ' The flag is shared. Any instance firing sets it for all, and any restart clears it
+            ' for all.
+            Return MyTimer1._ElapsedFlag
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Get timer's Elapsed event interval value (millisecond).
+    ''' </summary>
+    ''' <value>Get or set interval value (milliseconds).</value>
+    ''' <returns>Elapsed event interval value (millisecond)</returns>
+    <System.ComponentModel.Browsable(True), _
+         System.ComponentModel.Description("Get or Set interval (milliseconds)"), _
+         System.ComponentModel.DefaultValue(GetType(System.Int32), "50")> _
+   Property IntervalValue() As Integer
+        Get
+            Return MyTimer1._IntervalValue
+        End Get
+        Set(ByVal value As Integer)
+            ' Negative values are ignored and the previous value is kept.
+            If value >= 0 Then
+                ' Shared by every instance, and the running timer is not changed. Setting 200
+                ' while a 50 ms run is active still fires at 50 ms. The new value applies only at
+                ' the next restart.
+                MyTimer1._IntervalValue = value
+            End If
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Sub to restart timer.
+    ''' </summary>
+    ''' <remarks>After timer was restarted, Elapsed flag value is set to false.</remarks>
+    Public Sub RestartTimer()
+        ' Stopping first makes Start begin a full new interval instead of continuing the old
+        ' countdown.
+        Me.Stop()                      ' stop timer
+        ' Cleared before Start so the flag only reports this run's expiry.
+        MyTimer1._ElapsedFlag = False  ' set flag value to false
+        Me.Interval = MyTimer1._IntervalValue ' Set millisecond count.
+        Me.Start()                     ' start timer
+    End Sub
+
+
+End Class
