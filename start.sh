@@ -1,8 +1,22 @@
 #!/usr/bin/env bash
-# Starts one program of the suite from bin/: ./start.sh Suite_Configurazione_BY11250 /lang=en
+# Starts one program of the suite from bin/ (under xvfb-run when there is no display), with the
+# device stand-ins of stubs/ answering on pseudo-terminal pairs:
+#   ./start.sh GSM_Commander          GSM modem stand-in on /dev/ttyUSB2
+# The pairs end when the program ends.
 set -eu
-cd "$(dirname "$0")/bin"
+here=$(cd "$(dirname "$0")" && pwd)
+cd "$here/bin"
 name=$1; shift
 export MONO_IOMAP=all
-if [ -z "${DISPLAY:-}" ]; then exec xvfb-run -a mono "$name.exe" "$@"; fi
-exec mono "$name.exe" "$@"
+lines=$(mktemp -d)
+pids=""
+trap 'kill $pids 2>/dev/null; rm -rf "$lines"' EXIT
+line() { # line LINK MODE [options]: a pty pair, the tool's end at LINK, the stand-in on the other
+  local link=$1 mode=$2; shift 2
+  socat pty,raw,echo=0,link="$link" pty,raw,echo=0,link="$lines/$mode" & pids="$pids $!"
+  for _ in $(seq 50); do [ -e "$lines/$mode" ] && break; sleep 0.1; done
+  mono Devices.exe "$mode" "$lines/$mode" "$@" & pids="$pids $!"
+}
+line /dev/ttyUSB2 gsm
+export LD_PRELOAD="$here/bin/libptyioctl.so"
+if [ -z "${DISPLAY:-}" ]; then xvfb-run -a mono "$name.exe" "$@"; else mono "$name.exe" "$@"; fi

@@ -1,6 +1,8 @@
 Imports System.Threading
 Imports Xunit
 
+Namespace Launcher
+
 ''' <summary>
 ''' The launcher (007) run as the program runs it: its Main in an application domain of its own,
 ''' so that the entry assembly, and with it the title and the message resources, are the launcher's.
@@ -50,3 +52,5 @@ Public Class LauncherTests
     End Sub
 
 End Class
+
+End Namespace

@@ -1,6 +1,8 @@
 Imports System.Reflection
 Imports Xunit
 
+Namespace Launcher
+
 ''' <summary>The Skinner caption bar (006) on a form, as the programs put it there.</summary>
 Public Class SkinnerTests
 
@@ -32,3 +34,5 @@ Public Class SkinnerTests
     End Sub
 
 End Class
+
+End Namespace

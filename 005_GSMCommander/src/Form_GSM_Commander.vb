@@ -456,6 +456,9 @@ Public Class Form_GSM_Commander
                 If InStr(UCase(PortaCOM_Tx), "COM", CompareMethod.Text) > 0 Then
                     PortaCOM_Nr = CInt(Mid(PortaCOM_Tx, 4)) - 1
                     SortedList_NomiPorteCOM.Add(PortaCOM_Nr, PortaCOM_Tx)
+                ElseIf PortaCOM_Tx.StartsWith("/dev/") Then
+                    ' Mono names the ports by their device files; they follow the COM ports.
+                    SortedList_NomiPorteCOM.Add(100000 + SortedList_NomiPorteCOM.Count, PortaCOM_Tx)
                 End If
             Next
         End If
@@ -660,7 +663,7 @@ Public Class Form_GSM_Commander
         _serialPort.DataBits = 8
         _serialPort.StopBits = StopBits.One
         _serialPort.Handshake = Handshake.None
-        _serialPort.DiscardNull = False 'se attivato esclude dalla ricezione eventuali valori nulli 0x00
+        If Type.GetType("Mono.Runtime") Is Nothing Then _serialPort.DiscardNull = False 'se attivato esclude dalla ricezione eventuali valori nulli 0x00
         ' With Handshake None, RTS and DTR stay asserted for as long as the port is open.
         _serialPort.RtsEnable = True
         _serialPort.DtrEnable = True
@@ -705,6 +708,7 @@ Public Class Form_GSM_Commander
                     'Imposta le variabili interne del driver seriale con le configurazioni presenti sul pannello dei controlli
                     .PortName = My.Settings.PortaCOM
                     .Open()
+                    MonoDataReceived.Start(_serialPort, AddressOf _serialPort_DataReceived)
                 End If
 
                 'PREIMPOSTAZIONE DELLE VARIABILI
@@ -1354,7 +1358,7 @@ Fine:
                     Dim RisposteLines(), P_Risp, P_RisSplit As String
                     ' Lines are split on CR LF. The echo and OK lines are skipped by the
                     ' StartsWith test.
-                    RisposteLines = Split(Risposta, System.Environment.NewLine)
+                    RisposteLines = Split(Risposta, vbCrLf)
                     For Count As Integer = 0 To RisposteLines.Count - 1
                         Risposta = RisposteLines(Count)
                         If RisposteLines(Count).StartsWith("+CSQ:") Then
@@ -1435,7 +1439,7 @@ Fine:
                 ElseIf Risposta.Contains("OK") Then
                     'contiene il risultato positivo della richiesta
                     Dim RisposteLines(), P_Risp, P_RisSplit(), P_Risultato As String
-                    RisposteLines = Split(Risposta, System.Environment.NewLine)
+                    RisposteLines = Split(Risposta, vbCrLf)
                     For Count As Integer = 0 To RisposteLines.Count - 1
                         Risposta = RisposteLines(Count)
                         If RisposteLines(Count).StartsWith("+COPS:") Then
@@ -1505,7 +1509,7 @@ Fine:
                 ElseIf Risposta.Contains("OK") Then
                     'contiene il risultato positivo della richiesta
                     Dim RisposteLines(), P_RisSplit() As String
-                    RisposteLines = Split(Risposta, System.Environment.NewLine)
+                    RisposteLines = Split(Risposta, vbCrLf)
                     For Count As Integer = 0 To RisposteLines.Count - 1
                         Risposta = RisposteLines(Count)
                         If RisposteLines(Count).StartsWith("+CREG:") Then
@@ -1562,7 +1566,7 @@ Fine:
                 ElseIf Risposta.Contains("OK") Then
                     'contiene il risultato positivo della richiesta
                     Dim RisposteLines(), P_Risp As String
-                    RisposteLines = Split(Risposta, System.Environment.NewLine)
+                    RisposteLines = Split(Risposta, vbCrLf)
                     For Count As Integer = 0 To RisposteLines.Count - 1
                         Risposta = RisposteLines(Count)
                         If RisposteLines(Count).StartsWith("+CLCK:") Then
@@ -1827,7 +1831,7 @@ Fine:
                 ElseIf Risposta.Contains("OK") Then
                     'contiene il risultato positivo della richiesta
                     Dim RisposteLines(), P_Risp, P_RisSplit(), P_Risultato As String
-                    RisposteLines = Split(Risposta, System.Environment.NewLine)
+                    RisposteLines = Split(Risposta, vbCrLf)
                     For Count As Integer = 0 To RisposteLines.Count - 1
                         Risposta = RisposteLines(Count)
                         If RisposteLines(Count).StartsWith("+CPBS:") Then
@@ -1896,7 +1900,7 @@ Fine:
                 'contiene il risultato positivo della richiesta
                 Dim RisposteLines(), P_Risp, P_Char As String
                 Dim Counter, CounterRisposta As Integer
-                RisposteLines = Split(Risposta, System.Environment.NewLine)
+                RisposteLines = Split(Risposta, vbCrLf)
                 For Count As Integer = 0 To RisposteLines.Count - 1
                     Risposta = RisposteLines(Count)
                     If RisposteLines(Count).StartsWith("+CPBW:") Then
@@ -2053,7 +2057,7 @@ Fine:
                         ElseIf Risposta.Contains("OK") Then
                             'contiene il risultato positivo della richiesta
                             Dim RisposteLines() As String
-                            RisposteLines = Split(Risposta, System.Environment.NewLine)
+                            RisposteLines = Split(Risposta, vbCrLf)
                             For Count As Integer = 0 To RisposteLines.Count - 1
                                 Risposta = RisposteLines(Count)
                                 If RisposteLines(Count).StartsWith("+CPBR:") Then

@@ -1,0 +1,31 @@
+''' <summary>
+''' Stand-ins for the devices that the suite's tools reach over serial lines (a GSM modem, the
+''' PIC18F bootloader, the BY11250 Modbus slave); not the real devices. Each mode answers on the
+''' device side of a pseudo-terminal pair: Devices MODE PORT [options].
+''' </summary>
+Module Program
+
+    Function Main(args As String()) As Integer
+        If args.Length < 2 Then
+            Console.Error.WriteLine("usage: Devices gsm|boot|modbus PORT [options]")
+            Return 2
+        End If
+        Using line As New IO.FileStream(args(1), IO.FileMode.Open, IO.FileAccess.ReadWrite, IO.FileShare.ReadWrite, 1)
+            Select Case args(0)
+                Case "gsm"
+                    Call New GsmModem().Run(line)
+                Case Else
+                    Console.Error.WriteLine("unknown mode " & args(0))
+                    Return 2
+            End Select
+        End Using
+        Return 0
+    End Function
+
+    ''' <summary>Writes a reply to the line at once.</summary>
+    Sub Send(line As IO.Stream, data As Byte())
+        line.Write(data, 0, data.Length)
+        line.Flush()
+    End Sub
+
+End Module
