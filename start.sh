@@ -1,6 +1,8 @@
 #!/usr/bin/env bash
 # Starts one program of the suite from bin/ (under xvfb-run when there is no display), with the
 # device stand-ins of stubs/ answering on pseudo-terminal pairs:
+#   ./start.sh BY11250_Instrument     BY11250 Modbus stand-in (node 1) on /dev/ttyUSB1
+#   ./start.sh Modbus_Communicator    the same
 #   ./start.sh GSM_Commander          GSM modem stand-in on /dev/ttyUSB2
 # The pairs end when the program ends.
 set -eu
@@ -17,6 +19,7 @@ line() { # line LINK MODE [options]: a pty pair, the tool's end at LINK, the sta
   for _ in $(seq 50); do [ -e "$lines/$mode" ] && break; sleep 0.1; done
   mono Devices.exe "$mode" "$lines/$mode" "$@" & pids="$pids $!"
 }
+line /dev/ttyUSB1 modbus 1
 line /dev/ttyUSB2 gsm
 export LD_PRELOAD="$here/bin/libptyioctl.so"
 if [ -z "${DISPLAY:-}" ]; then xvfb-run -a mono "$name.exe" "$@"; else mono "$name.exe" "$@"; fi

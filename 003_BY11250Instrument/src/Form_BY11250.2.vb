@@ -465,4 +465,38 @@ Partial Public Class Form_BY11250
     End Function
 
 
+
+    ''' <summary>Raised by a failed reply; the next reply with data resets the display once.</summary>
+    Public F_ErrCom As Boolean = False
+
+    ''' <summary>
+    ''' The disconnected view, shown at load, on STOP and once after a communication error: every
+    ''' panel greyed out, no values, every lamp off.
+    ''' </summary>
+    Public Sub Initialize_Display() Handles Me.Load
+        Pannello_Energie.Enabled = False
+        Pannello_Pot_e_PF.Enabled = False
+        Pannello_3_Rele.Enabled = False
+        Pannello_GSM.Enabled = False
+        For Each valore In {LB_ENE_ATTIVA, LB_ENE_REATTIVA, LB_POT_ATTIVA, LB_POT_REATTIVA, LB_FATTORE_DI_POTENZA}
+            valore.Text = ""
+            valore.BackColor = Color.Gainsboro
+        Next
+        For Each testo In {LB_SOGLIAW_ALTA_ON, LB_SOGLIAW_ALTA_OFF, LB_SOGLIAW_BASSA_ON, LB_SOGLIAW_BASSA_OFF, LB_SOGLIAQ_ALTA_ON, LB_SOGLIAQ_ALTA_OFF,
+                           LB_SOGLIAPF_BASSO_ON, LB_SOGLIAPF_BASSO_OFF, LB_FUNZIONE_RELE1, LB_FUNZIONE_RELE2, LB_FUNZIONE_RELE3,
+                           LB_VAL_SOGLIAON_RELE1, LB_VAL_SOGLIAOFF_RELE1, LB_VAL_SOGLIAON_RELE2, LB_VAL_SOGLIAOFF_RELE2, LB_VAL_SOGLIAON_RELE3, LB_VAL_SOGLIAOFF_RELE3,
+                           LB_STATO_GSM, LB_LIVELLO_SEGNALE_GSM, LB_QUALITA_SEGNALE_GSM, LB_FW_VERSION, LB_BOOTVERSION, LB_SERIAL_NUMBER}
+            testo.Text = ""
+        Next
+        For Each lampada In {LB_STATO_W_ALTA, LB_STATO_W_NORMALE, LB_STATO_W_BASSA, LB_STATO_Q_ALTA, LB_STATO_Q_NORMALE, LB_STATO_PF_BASSO, LB_STATO_PF_NORMALE}
+            lampada.BackColor = Color.White
+        Next
+        For Each led In {LB_LED_STATO_RELE1, LB_LED_STATO_RELE2, LB_LED_STATO_RELE3, LB_LED_ROSSO_GSM, LB_LED_GIALLO_GSM, LB_LED_VERDE_GSM, LB_LED_STATO_IN_TENS, LB_LED_STATO_IN_CORR}
+            led.BackColor = Colore_LedRosso_OFF
+        Next
+        LB_STATO_GSM.BackColor = Pannello_GSM.BackColor
+        LB_DATA_GSM.Text = "gg.mm.aaaa"
+        LB_ORA_GSM.Text = "hh:mm,ss"
+    End Sub
+
 End Class

@@ -472,6 +472,9 @@ Public Class MDI_Form_Terminal
                     ' so "COM3" gets key 2 and "COM10" gets key 9. Ports therefore sort
                     ' numerically (COM9 before COM10), not as text.
                     Vett_Porte_Disponibili.Add(CType(CInt(Mid(Account_Loop, 4)) - 1, Integer), Account_Loop) ' NB : SortedList vuole un numero d'ordine
+                ElseIf Account_Loop.StartsWith("/dev/") Then
+                    ' Mono names the ports by their device files; they follow the COM ports.
+                    Vett_Porte_Disponibili.Add(100000 + Vett_Porte_Disponibili.Count, Account_Loop)
                 End If
             Next Account_Loop
             '

@@ -341,6 +341,7 @@ Public Class MasterModbus
             'Apro la porta COM
             If IsOpen = False Then
                 Open()
+                MonoDataReceived.Start(Me, Sub() ME_DataReceived(Me, Nothing))
             End If
 
             'Genera l'evento di start modbus TX

@@ -633,6 +633,9 @@ Partial Public Class Form_Modbus_Dialog
                     ' The key is the port number minus one, so the list sorts numerically: COM2
                     ' gets 1 and COM10 gets 9. A repeated number throws in SortedList.Add.
                     lista_seriali.Add(my_port_num - 1, my_port)
+                ElseIf my_port.StartsWith("/dev/") Then
+                    ' Mono names the ports by their device files; they follow the COM ports.
+                    lista_seriali.Add(100000 + lista_seriali.Count, my_port)
                 End If
             Next
         End If

@@ -22,6 +22,7 @@ Public Class MDI_SetupMDB
 
     Private ActiveChildForm As New Form_Modbus_Dialog
     Private FormSkinner As Skinner.FormSkin
+    Private Pannello_Comandi As Panel
 
 
 #Region " EVENT CTOR FORM GENERALE -> PARENT "
@@ -56,6 +57,8 @@ Public Class MDI_SetupMDB
 
             'Form e controlli - Setup
             Me.Controls.Clear()
+            ' Clear took the MdiClient too: a new one is made for the child windows.
+            Me.IsMdiContainer = False
             Me.IsMdiContainer = True
             Me.AutoScaleMode = Windows.Forms.AutoScaleMode.Font
             Me.Text = My.Application.Info.Title & " - " & My.Application.Info.Version.ToString
