@@ -106,7 +106,7 @@ Public Module Modulo_Comune
             If files.Length = 0 Then Return False
             Array.Sort(files, StringComparer.OrdinalIgnoreCase)
             Dim tabelle(files.Length - 1) As TabellaMDB
-            Dim prodotto = "", modello = "", versione = ""
+            Dim atteso() As String = {"", "", ""}
             For t = 0 To files.Length - 1
                 Dim doc As New XmlDocument
                 doc.Load(files(t))
@@ -117,9 +117,7 @@ Public Module Modulo_Comune
                 tabelle(t).PrefPortName = campo(radice, "PrefPortName", "")
                 tabelle(t).PrefPortSpeed = campo(radice, "PrefPortSpeed", "0")
                 tabelle(t).PrefDelay = campo(radice, "PrefDelay", "0")
-                prodotto = campo(radice, "PRODOTTO", prodotto)
-                modello = campo(radice, "MODELLO", modello)
-                versione = campo(radice, "VERSIONE", versione)
+                atteso = {campo(radice, "PRODOTTO", atteso(0)), campo(radice, "MODELLO", atteso(1)), campo(radice, "VERSIONE", atteso(2))}
                 Dim righe = radice.GetElementsByTagName("Registro")
                 If righe.Count = 0 Then Return False
                 ReDim tabelle(t).Registri(righe.Count - 1)
@@ -144,9 +142,9 @@ Public Module Modulo_Comune
             Next
             TabellaRegistri = tabelle
             NumTabelleReg = tabelle.Length
-            PRODOTTO = prodotto
-            MODELLO = modello
-            VERSIONE = versione
+            PRODOTTO = atteso(0)
+            MODELLO = atteso(1)
+            VERSIONE = atteso(2)
             Return True
         Catch ex As Exception When TypeOf ex Is IO.IOException OrElse TypeOf ex Is XmlException OrElse TypeOf ex Is UnauthorizedAccessException
             Return False

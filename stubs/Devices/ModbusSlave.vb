@@ -5,7 +5,7 @@
 ''' </summary>
 Public Class ModbusSlave
 
-    Public ReadOnly Node As Byte
+    Public Node As Byte
     Public ReadOnly Registers As Dictionary(Of Integer, Integer)
     Public Const TurnaroundMs As Integer = 50
 
