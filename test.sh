@@ -12,6 +12,18 @@ if [ -n "$need" ]; then
 fi
 dotnet build Suite.slnx -nologo -v q
 gcc -shared -fPIC -O2 -o bin/libptyioctl.so stubs/ptyioctl.c -ldl
+# The launcher starts each tool by its name and waits while a process of that name runs. Mono
+# names a process after its binary, so each tool gets bin/NAME, a runner that runs it under a
+# link (or copy) of the Mono runtime bearing the tool's name, in bin/runners.
+mono_bin=$(readlink -f "$(command -v mono-sgen)")
+mkdir -p bin/runners
+for tool in BOOT_18F BY11250_Config_Editor BY11250_Instrument Modbus_Communicator GSM_Commander hercules_3-2-8; do
+  runner=bin/$tool assembly='$here/'$tool.exe
+  [ "$tool" = hercules_3-2-8 ] && runner=bin/$tool.exe assembly='$here/runners/'$tool.exe
+  ln -f "$mono_bin" "bin/runners/$tool" 2>/dev/null || cp -f "$mono_bin" "bin/runners/$tool"
+  printf '#!/bin/sh\n# Runs %s under the Mono runtime named after it, so that it is found by its name.\nhere=$(dirname "$0")\nexec "$here/runners/%s" "%s" "$@"\n' "$tool" "$tool" "$assembly" > "$runner"
+  chmod +x "$runner"
+done
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
 cd tests/bin
 # Each part's tests run in a runner of their own: the tools run their own endless loops in the
@@ -22,19 +34,19 @@ xpid=$!
 trap 'kill $xpid 2>/dev/null' EXIT
 passed=0; failed=0
 for part in Launcher Gsm Modbus Instrument Communicator; do
-  log=$(mktemp)
+  log=$(mktemp)  # kept as tests/bin/PART.log, stack traces included
   DISPLAY=:97 MONO_IOMAP=all LD_PRELOAD="$PWD/../../bin/libptyioctl.so" \
-    mono "$runner" Tests.dll -noshadow -appdomains denied -namespace "Tests.$part" >"$log" 2>&1 &
+    mono --debug "$runner" Tests.dll -noshadow -appdomains denied -namespace "Tests.$part" >"$log" 2>&1 &
   tpid=$!
   for _ in $(seq 1200); do
     grep -q 'Total: [0-9]*, Errors' "$log" && break
     kill -0 $tpid 2>/dev/null || break
     sleep 1
   done
-  sleep 1; { kill -9 $tpid; wait $tpid; } 2>/dev/null || true
+  sleep 1; { pkill -9 -P $tpid; kill -9 $tpid; wait $tpid; } 2>/dev/null || true
   grep -v '^ *at \|^\s*$\|GLib\|X locale\|^===\|xUnit.net Console' "$log"
   line=$(grep -o 'Total: [0-9]*, Errors: [0-9]*, Failed: [0-9]*' "$log" | tail -1)
-  rm -f "$log"
+  mv -f "$log" "$part.log"
   if [ -z "$line" ]; then echo "  $part: the runner gave no summary"; failed=$((failed + 1)); continue; fi
   set -- $(echo "$line" | tr -dc '0-9 ')
   echo "  $part: $line"

@@ -210,6 +210,7 @@ Public Class GsmCommanderTests
         S.Ui.Click(Main, "Button_FactoryConfig")
         S.Answer("Factory Defined Configuration command executed")
         Assert.Equal("SM", S.Modem.Storage)
+        Assert.True(ToolDomain.Until(Function() Not S.Connected()))
         S.Connect()
         S.Ui.Click(Main, "Button_ReadCurrentPhoneBook")
         Assert.True(ToolDomain.Until(Function() S.Ui.Read(Main, "RichTextBox_ReadPhoneBook.Text").Contains("Service")))

@@ -1,54 +1,67 @@
-Imports System.Threading
 Imports Xunit
 
 Namespace Launcher
 
-''' <summary>
-''' The launcher (007) run as the program runs it: its Main in an application domain of its own,
-''' so that the entry assembly, and with it the title and the message resources, are the launcher's.
-''' </summary>
+''' <summary>The launcher (007) run as the program runs: its own Main, in an application domain of its own.</summary>
+Public Class LauncherSession
+    Public Const Main As String = "Form_Selector"
+    Public ReadOnly Tool As New ToolDomain("Suite_Configurazione_BY11250")
+
+    Public Sub New()
+        ToolDomain.Until(Function() Tool.Agent.IsOpen(Main) AndAlso Tool.Agent.ControlTypes(Main).Contains("FormSkin"))
+    End Sub
+End Class
+
 Public Class LauncherTests
+    Implements IClassFixture(Of LauncherSession)
 
-    Private Shared Function Probe(Of T)(domain As AppDomain, check As CrossAppDomainDelegate) As T
-        For i = 1 To 200
-            domain.DoCallBack(check)
-            Dim r = domain.GetData("probe")
-            If r IsNot Nothing Then Return CType(r, T)
-            Thread.Sleep(100)
-        Next
-        Return Nothing
-    End Function
+    Private ReadOnly Ui As Agent
+    Private Const Main As String = LauncherSession.Main
 
-    Private Shared Sub ReadSelector()
-        Dim f = Application.OpenForms.OfType(Of Suite_Configurazione_BY11250.Form_Selector)().FirstOrDefault()
-        If f Is Nothing OrElse Not f.IsHandleCreated Then Return
-        Dim r = CStr(f.Invoke(Function()
-                                  Dim skin = f.Controls.OfType(Of Skinner.FormSkin)().SingleOrDefault()
-                                  If skin Is Nothing Then Return Nothing
-                                  Dim area = Screen.PrimaryScreen.WorkingArea
-                                  Dim centred = Math.Abs(f.Left + f.Width \ 2 - (area.Left + area.Width \ 2)) <= 1
-                                  Return String.Join("|", f.Text, centred, skin.Dock, f.FormBorderStyle,
-                                                     f.ToolTip_FWUpdate.GetToolTip(f.BTN_FirmwareUpdater),
-                                                     f.ToolTip_HWTerminal.GetToolTip(f.BTN_HWGROUP_Terminal))
-                              End Function))
-        If r IsNot Nothing Then AppDomain.CurrentDomain.SetData("probe", r)
+    Public Sub New(session As LauncherSession)
+        Ui = session.Tool.Agent
+    End Sub
+
+    ''' <summary>Puts a folder first on the PATH the launcher's children are started with.</summary>
+    Private Shared Sub PathFirst(folder As String)
+        Environment.SetEnvironmentVariable("PATH", folder & IO.Path.PathSeparator & Environment.GetEnvironmentVariable("PATH"))
     End Sub
 
     <Fact>
-    Public Sub Launcher_opens_the_selector_centred_titled_skinned_with_its_tooltips()
-        Dim dir = IO.Path.GetDirectoryName(GetType(LauncherTests).Assembly.Location)
-        Dim domain = AppDomain.CreateDomain("launcher", Nothing, New AppDomainSetup With {.ApplicationBase = dir})
-        Dim t As New Thread(Sub()
-                                Try
-                                    domain.ExecuteAssembly(IO.Path.Combine(dir, "Suite_Configurazione_BY11250.exe"))
-                                Catch ex As AppDomainUnloadedException
-                                End Try
-                            End Sub)
-        t.IsBackground = True
-        t.SetApartmentState(ApartmentState.STA)
-        t.Start()
-        Dim seen = Probe(Of String)(domain, AddressOf ReadSelector)
-        Assert.Equal("Suite_Configurazione_BY11250 - 1.0.0.0|True|Top|None|Aggiornamento del firmware (BOOT 18F)|Terminale seriale HW group", seen)
+    Public Sub The_selector_opens_centred_titled_skinned_and_with_its_tooltips()
+        Assert.Equal("Suite_Configurazione_BY11250 - 1.0.0.0", Ui.Read(Main, "Text"))
+        Assert.Equal(CStr(FormBorderStyle.None), Ui.Read(Main, "FormBorderStyle"))
+        Dim area = Screen.PrimaryScreen.WorkingArea
+        Assert.InRange(CInt(Ui.Read(Main, "Left")) + CInt(Ui.Read(Main, "Width")) \ 2, area.Width \ 2 - 1, area.Width \ 2 + 1)
+        Assert.Equal("Aggiornamento del firmware (BOOT 18F)", Ui.ToolTip(Main, "ToolTip_FWUpdate", "BTN_FirmwareUpdater"))
+        Assert.Equal("Terminale seriale HW group", Ui.ToolTip(Main, "ToolTip_HWTerminal", "BTN_HWGROUP_Terminal"))
+    End Sub
+
+    <Fact>
+    Public Sub A_button_hides_the_selector_while_its_tool_runs_and_brings_it_back_when_it_ends()
+        PathFirst(IO.Path.GetFullPath(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(LauncherTests).Assembly.Location), "..", "..", "bin")))
+        Ui.Click(Main, "BTN_GSM_Terminal")
+        Assert.True(ToolDomain.Until(Function() Process.GetProcessesByName("GSM_Commander").Length > 0))
+        Assert.True(ToolDomain.Until(Function() Ui.Read(Main, "Visible") = "False"))
+        Threading.Thread.Sleep(1000)
+        Assert.Equal("False", Ui.Read(Main, "Visible"))
+        For Each tool In Process.GetProcessesByName("GSM_Commander")
+            tool.Kill()
+        Next
+        Assert.True(ToolDomain.Until(Function() Ui.Read(Main, "Visible") = "True"))
+    End Sub
+
+    <Fact>
+    Public Sub The_link_label_hands_its_text_to_the_URL_opener()
+        Dim folder = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
+        IO.Directory.CreateDirectory(folder)
+        Dim opened = IO.Path.Combine(folder, "opened")
+        IO.File.WriteAllText(IO.Path.Combine(folder, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$@"" > " & opened & vbLf)
+        Process.Start("chmod", "+x " & IO.Path.Combine(folder, "xdg-open")).WaitForExit()
+        PathFirst(folder)
+        Ui.Handle(Main, "LinkLabel1_LinkClicked", "LinkLabel1")
+        Assert.True(ToolDomain.Until(Function() IO.File.Exists(opened) AndAlso IO.File.ReadAllText(opened) <> ""))
+        Assert.Equal(Ui.Read(Main, "LinkLabel1.Text"), IO.File.ReadAllText(opened).Trim())
     End Sub
 
 End Class

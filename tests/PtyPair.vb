@@ -14,6 +14,7 @@ Public NotInheritable Class PtyPair
     Public Sub New(link As String)
         Me.Link = link
         DeviceEnd = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
+        IO.File.Delete(link)
         Socat = Process.Start(New ProcessStartInfo("socat", "pty,raw,echo=0,link=" & link & " pty,raw,echo=0,link=" & DeviceEnd) With {.UseShellExecute = False})
         ToolDomain.Until(Function() IO.File.Exists(link) AndAlso IO.File.Exists(DeviceEnd), 5)
     End Sub

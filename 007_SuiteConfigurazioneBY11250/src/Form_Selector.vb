@@ -369,6 +369,7 @@ Public Class Form_Selector
     Private Sub LinkLabel1_LinkClicked(sender As Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
         ' sender is read late-bound, so this needs Option Strict Off; the label's visible text is
         ' the address handed to the shell.
-        System.Diagnostics.Process.Start(sender.text)
+        ' Mono does not hand a URL to the desktop's opener by itself: there it goes to xdg-open.
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then System.Diagnostics.Process.Start("xdg-open", sender.text) Else System.Diagnostics.Process.Start(sender.text)
     End Sub
 End Class

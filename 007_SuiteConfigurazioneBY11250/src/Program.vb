@@ -10,6 +10,8 @@ Friend Class Program
             If proc.Length = 0 Then
                 Process.Start(processname, args)
             End If
+            ' Mono has no thread affinity: its ProcessThread members throw, so the tool runs as started.
+            If Type.GetType("Mono.Runtime") IsNot Nothing Then Exit Sub
             ' Query again to include a just-started instance.
             proc = Process.GetProcessesByName(processname)
             Dim threads As ProcessThreadCollection = proc(0).Threads
