@@ -33,7 +33,7 @@ Xvfb :97 -screen 0 1280x1024x24 >/dev/null 2>&1 &
 xpid=$!
 trap 'kill $xpid 2>/dev/null' EXIT
 passed=0; failed=0
-for part in Launcher Gsm Modbus Instrument Communicator; do
+for part in Launcher Gsm Modbus Instrument Communicator Boot; do
   log=$(mktemp)  # kept as tests/bin/PART.log, stack traces included
   DISPLAY=:97 MONO_IOMAP=all LD_PRELOAD="$PWD/../../bin/libptyioctl.so" \
     mono --debug "$runner" Tests.dll -noshadow -appdomains denied -namespace "Tests.$part" >"$log" 2>&1 &

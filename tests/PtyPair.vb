@@ -23,7 +23,7 @@ Public NotInheritable Class PtyPair
     Public Sub Serve(device As Action(Of IO.Stream))
         Dim t As New Thread(Sub()
                                 Try
-                                    Using s As New IO.FileStream(DeviceEnd, IO.FileMode.Open, IO.FileAccess.ReadWrite, IO.FileShare.ReadWrite, 1)
+                                    Using s As New Devices.SerialLine(DeviceEnd)
                                         device(s)
                                     End Using
                                 Catch ex As IO.IOException

@@ -18,6 +18,15 @@ Module DichiarazioniPubbliche
         ''' This array is Nothing in every new Elementi_XML value until it is sized.
         ''' </summary>
         Dim a() As Nome_Valore
+        ''' <summary>The same array as a, under the name the XML functions give it.</summary>
+        Property Nome_Val As Nome_Valore()
+            Get
+                Return a
+            End Get
+            Set(value As Nome_Valore())
+                a = value
+            End Set
+        End Property
         Dim RetCount_XML As Integer
         Dim Valore As String
     End Structure

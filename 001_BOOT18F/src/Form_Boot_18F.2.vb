@@ -196,7 +196,7 @@ Partial Public Class Form_Boot_18F
         ' Stopped first, so polling runs again only if a branch below restarts it. With no reply
         ' and no pending connection request, the timer stays stopped.
         TimerPrincipale.Stop()
-        Dim uPic_Read_Device As uPic_Read
+        Dim uPic_Read_Device As BootVersion
 
         uPic_Read_Device = ReadVersion()
         ' An empty major boot version is taken to mean the device did not answer.

@@ -381,6 +381,10 @@ ProblemaRisoluzione:
                         TSSB_PortaCom.Text = CommPort       '## MOD 29-04-2008
                         PortaPresenteInElenco = True        '## MOD 29-04-2008
                     End If                                  '## MOD 29-04-2008
+                ElseIf CommPort.StartsWith("/dev/") Then
+                    ' Mono names the ports by their device files; they follow the COM ports.
+                    ElencoPorteDaOrdinare.Add(100000 + ElencoPorteDaOrdinare.Count, CommPort)
+                    If CommPort = NomePorta Then TSSB_PortaCom.Text = CommPort : PortaPresenteInElenco = True
                 End If
             Next
         Else
@@ -472,7 +476,7 @@ ProblemaRisoluzione:
         _serialPort.StopBits = StopBits.One
         _serialPort.Handshake = Handshake.None
         ' Zero bytes are kept in the input buffer, since memory images can contain 0x00 bytes.
-        _serialPort.DiscardNull = False
+        If Type.GetType("Mono.Runtime") Is Nothing Then _serialPort.DiscardNull = False
         _serialPort.RtsEnable = True
         _serialPort.DtrEnable = True
     End Sub

@@ -1705,20 +1705,20 @@ METODO_1:
         Dim tt As Double
         ' Timer counts seconds since midnight. The read ends when 0.5 s pass with no byte
         ' received, because tt is refreshed on every byte.
-        tt = Timer
+        tt = DateAndTime.Timer
         Do While True
             My.Application.DoEvents()
 
-            If (_serialPort.IsOpen = False) Or (tt + 0.5 < Timer) Then
+            If (_serialPort.IsOpen = False) Or (tt + 0.5 < DateAndTime.Timer) Then
                 Exit Do
             End If
 
             If _serialPort.BytesToRead > 0 Then
-                tt = Timer
+                tt = DateAndTime.Timer
                 Form_Boot_18F.TSSB_Led_TX.BackColor = Color.Olive
                 Form_Boot_18F.TSSB_Led_RX.BackColor = Color.GreenYellow
                 IndexByte = _serialPort.ReadByte
-                tt = Timer
+                tt = DateAndTime.Timer
                 If (_serialPort.IsOpen = False) Then
                     Exit Do
                 End If
@@ -1760,7 +1760,7 @@ METODO_1:
                         numbytes = numbytes + 1
                 End Select
 
-                tt = Timer
+                tt = DateAndTime.Timer
             End If
 
         Loop

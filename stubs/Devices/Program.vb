@@ -7,13 +7,18 @@ Module Program
 
     Function Main(args As String()) As Integer
         If args.Length < 2 Then
-            Console.Error.WriteLine("usage: Devices gsm|boot|modbus PORT [options]; modbus PORT [NODE [REGISTER-FILE]]")
+            Console.Error.WriteLine("usage: Devices gsm|boot|modbus PORT [options]; modbus PORT [NODE [REGISTER-FILE]]; boot PORT [CPU-HEX [I2C-HEX]]")
             Return 2
         End If
-        Using line As New IO.FileStream(args(1), IO.FileMode.Open, IO.FileAccess.ReadWrite, IO.FileShare.ReadWrite, 1)
+        Using line As New SerialLine(args(1))
             Select Case args(0)
                 Case "gsm"
                     Call New GsmModem().Run(line)
+                Case "boot"
+                    Dim device As New BootDevice
+                    If args.Length > 2 Then device.LoadHex(IO.File.ReadAllText(args(2)))
+                    If args.Length > 3 Then device.LoadHex(IO.File.ReadAllText(args(3)), True)
+                    device.Run(line)
                 Case "modbus"
                     Dim node = If(args.Length > 2, CByte(args(2)), CByte(1))
                     Dim bank = If(args.Length > 3, args(3), IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "BY11250.registers"))
