@@ -1217,10 +1217,6 @@ ERR_SCRITTURA:
                 End If
             Next
 
-            If k = FileMemory.Count Then
-                Exit Do
-            End If
-
             kk = kk + 1
             NumeroBytesScritti = NumeroBytesScritti - 1
 
