@@ -3,7 +3,7 @@
 set -euo pipefail
 cd "$(dirname "$0")"
 need=""
-for p in mono-runtime mono-devel libmono-system-windows-forms4.0-cil xvfb xauth socat gcc; do
+for p in mono-runtime mono-devel libmono-system-windows-forms4.0-cil xvfb socat gcc procps; do
   dpkg -s "$p" >/dev/null 2>&1 || need="$need $p"
 done
 if [ -n "$need" ]; then
