@@ -4,26 +4,19 @@ Namespace Boot
 
 ''' <summary>BOOT_18F (001) run as the program runs, on a pty pair to the PIC18F bootloader stand-in.</summary>
 Public Class BootSession
-    Implements IDisposable
+    Inherits ToolSession
     Public Const Main As String = "Form_Boot_18F"
-    Public ReadOnly Line As New PtyPair("/dev/ttyUSB17")
     Public ReadOnly Device As New Devices.BootDevice
-    Public ReadOnly Tool As New ToolDomain("BOOT_18F")
     Public ReadOnly Folder As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
 
     Public Sub New()
+        MyBase.New("BOOT_18F", "/dev/ttyUSB17")
         IO.Directory.CreateDirectory(Folder)
         Device.LoadHex(IntelHex(CpuImage(1)))
         Device.LoadHex(IntelHex(I2CImage(1)), True)
         Line.Serve(AddressOf Device.Run)
         ToolDomain.Until(Function() Ui.IsOpen(Main))
     End Sub
-
-    Public ReadOnly Property Ui As Agent
-        Get
-            Return Tool.Agent
-        End Get
-    End Property
 
     ''' <summary>Writes a package of the given application version and returns its path.</summary>
     Public Function PackageFile(version As Byte, Optional packVersion As String = "01") As String
@@ -119,9 +112,6 @@ Public Class BootSession
         Return Status()
     End Function
 
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Line.Dispose()
-    End Sub
 End Class
 
 Public Class BootTests

@@ -4,24 +4,17 @@ Namespace Communicator
 
 ''' <summary>Modbus_Communicator (004) run as the program runs, on a pty pair to the BY11250 Modbus stand-in.</summary>
 Public Class CommunicatorSession
-    Implements IDisposable
+    Inherits ToolSession
     Public Const Main As String = "MDI_SetupMDB"
     Public Const Misure As String = "BY11250 Misure"
     Public Const Soglie As String = "BY11250 Soglie"
-    Public ReadOnly Line As New PtyPair("/dev/ttyUSB16")
     Public ReadOnly Slave As New Devices.ModbusSlave(1, Devices.ModbusSlave.Load("BY11250.registers"))
-    Public ReadOnly Tool As New ToolDomain("Modbus_Communicator")
 
     Public Sub New()
+        MyBase.New("Modbus_Communicator", "/dev/ttyUSB16")
         Line.Serve(AddressOf Slave.Run)
         ToolDomain.Until(Function() Ui.IsOpen(Main))
     End Sub
-
-    Public ReadOnly Property Ui As Agent
-        Get
-            Return Tool.Agent
-        End Get
-    End Property
 
     ''' <summary>Chooses the BY11250 folder as a person does and waits for one window per table.</summary>
     Public Sub OpenTables()
@@ -41,9 +34,6 @@ Public Class CommunicatorSession
         Assert.True(ToolDomain.Until(Function() Ui.Read(window, "F_Richiesta_Connessione") = "True"))
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Line.Dispose()
-    End Sub
 End Class
 
 Public Class CommunicatorTests

@@ -4,16 +4,8 @@ Namespace Gsm
 
 ''' <summary>GSM_Commander (005) run as the program runs, on a pty pair to the GSM modem stand-in.</summary>
 Public Class GsmSession
-    Implements IDisposable
+    Inherits ToolSession
     Public Const Main As String = "Form_GSM_Commander"
-    Public ReadOnly Line As New PtyPair("/dev/ttyUSB12")
-    Public ReadOnly Tool As New ToolDomain("GSM_Commander")
-
-    Public ReadOnly Property Ui As Agent
-        Get
-            Return Tool.Agent
-        End Get
-    End Property
 
     ''' <summary>Waits for a message box, checks its text and answers it.</summary>
     Public Sub Answer(expected As String)
@@ -38,6 +30,7 @@ Public Class GsmSession
     Public Reply As Func(Of String, String) = Function(c) Nothing
 
     Public Sub New()
+        MyBase.New("GSM_Commander", "/dev/ttyUSB12")
         Line.Serve(AddressOf Modem.Run)
         Faulty.Serve(Sub(s)
                          Dim command As New Text.StringBuilder
@@ -70,8 +63,8 @@ Public Class GsmSession
         Assert.True(ToolDomain.Until(Function() Ui.Read(Main, "GO_STOP.Text") = "GO", 20))
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Line.Dispose()
+    Public Overrides Sub Dispose()
+        MyBase.Dispose()
         Faulty.Dispose()
     End Sub
 

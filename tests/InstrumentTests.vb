@@ -4,23 +4,16 @@ Namespace Instrument
 
 ''' <summary>BY11250_Instrument (003) run as the program runs, on a pty pair to the BY11250 Modbus stand-in.</summary>
 Public Class InstrumentSession
-    Implements IDisposable
+    Inherits ToolSession
     Public Const Main As String = "MDI_Form_Terminal"
     Public Const Panel As String = "Form_BY11250"
-    Public ReadOnly Line As New PtyPair("/dev/ttyUSB15")
     Public ReadOnly Slave As New Devices.ModbusSlave(1, Devices.ModbusSlave.Load("BY11250.registers"))
-    Public ReadOnly Tool As New ToolDomain("BY11250_Instrument")
 
     Public Sub New()
+        MyBase.New("BY11250_Instrument", "/dev/ttyUSB15")
         Line.Serve(AddressOf Slave.Run)
         ToolDomain.Until(Function() Ui.IsOpen(Main) AndAlso Ui.IsOpen(Panel))
     End Sub
-
-    Public ReadOnly Property Ui As Agent
-        Get
-            Return Tool.Agent
-        End Get
-    End Property
 
     Public Function Polling() As Boolean
         Return Ui.Read(Main, "F_Richiesta_Connessione") = "True"
@@ -40,9 +33,6 @@ Public Class InstrumentSession
         Assert.True(ToolDomain.Until(Function() Not Polling()))
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Line.Dispose()
-    End Sub
 End Class
 
 Public Class InstrumentTests
