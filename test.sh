@@ -28,15 +28,19 @@ runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.conso
 cd tests/bin
 # Each part's tests run in a runner of their own: the tools run their own endless loops in the
 # test process, which Mono does not end at exit, and two of them in one process would share
-# native state. A run is over when its runner prints its summary.
+# native state. A run is over when its runner prints its summary. The config editor's start
+# cases run one a runner: the program ends the process once its message box closes, and two
+# programs' message boxes in one process do not mix.
 Xvfb :97 -screen 0 1280x1024x24 >/dev/null 2>&1 &
 xpid=$!
 trap 'kill $xpid 2>/dev/null' EXIT
 passed=0; failed=0
-for part in Launcher Gsm Modbus Instrument Communicator Boot; do
+starts=$(sed -n 's/.*Public Sub \(Starting_[A-Za-z_]*\)().*/EditorStart.EditorStartTests.\1/p' ../EditorStartTests.vb)
+for part in Launcher Gsm Modbus Instrument Communicator Boot Editor $starts; do
   log=$(mktemp)  # kept as tests/bin/PART.log, stack traces included
+  filter="-namespace Tests.$part"; case $part in *.*) filter="-method Tests.$part";; esac
   DISPLAY=:97 MONO_IOMAP=all LD_PRELOAD="$PWD/../../bin/libptyioctl.so" \
-    mono --debug "$runner" Tests.dll -noshadow -appdomains denied -namespace "Tests.$part" >"$log" 2>&1 &
+    mono --debug "$runner" Tests.dll -noshadow -appdomains denied $filter >"$log" 2>&1 &
   tpid=$!
   for _ in $(seq 1200); do
     grep -q 'Total: [0-9]*, Errors' "$log" && break

@@ -36,8 +36,13 @@ Public Class EditorSession
     End Function
 End Class
 
+<CollectionDefinition("Editor")>
+Public Class EditorCollection
+    Implements ICollectionFixture(Of EditorSession)
+End Class
+
+<Collection("Editor")>
 Public Class EditorTests
-    Implements IClassFixture(Of EditorSession)
 
     Private ReadOnly Session As EditorSession
     Private ReadOnly Ui As Agent

@@ -44,12 +44,12 @@ Public Class Application_Form
     End Function
 
     'Riempie la memoria (FFh dove il file non ha dati) dalle righe "indirizzo XX XX ..." di un segmento
-    Private Sub Carica_Memoria(ByVal Segmento As String, ByVal Memoria() As Byte)
+    Private Sub Carica_Memoria(ByVal Segmento As StringBuilder6, ByVal Memoria() As Byte)
         For i As Integer = 0 To Memoria.Length - 1
             Memoria(i) = &HFF
         Next
         If Segmento Is Nothing Then Exit Sub
-        For Each Riga As String In Split(Segmento, vbLf)
+        For Each Riga As String In Split(CStr(Segmento), vbLf)
             If Len(Riga) <= 6 Then Continue For
             Dim Indirizzo As Integer = CInt("&H" & Mid(Riga, 1, 6))
             Dim Celle() As String = Split(Mid(Riga, 8), " ")
