@@ -36,7 +36,7 @@ xpid=$!
 trap 'kill $xpid 2>/dev/null' EXIT
 passed=0; failed=0
 starts=$(sed -n 's/.*Public Sub \(Starting_[A-Za-z_]*\)().*/EditorStart.EditorStartTests.\1/p' ../EditorStartTests.vb)
-for part in Launcher Gsm Modbus Instrument Communicator Boot Editor $starts; do
+for part in Launcher Gsm Modbus Instrument Communicator Boot Editor Configurator $starts; do
   log=$(mktemp)  # kept as tests/bin/PART.log, stack traces included
   filter="-namespace Tests.$part"; case $part in *.*) filter="-method Tests.$part";; esac
   DISPLAY=:97 MONO_IOMAP=all LD_PRELOAD="$PWD/../../bin/libptyioctl.so" \

@@ -42,7 +42,8 @@ Module Funzioni_Device
 
     ''' <summary>
     ''' Strips the 6-digit addresses from an absolute buffer and repacks every two-character cell,
-    ''' "--" included, into address-less lines of 16. Empty input returns "".
+    ''' "--" included, into address-less lines of 16; CompactFlag drops the "--" cells before the
+    ''' first byte and after the last. Empty input returns "".
     ''' </summary>
     Public Function RelativeMem(AbsFileStringa As String, CompactFlag As Boolean) As String
 
@@ -75,10 +76,10 @@ Module Funzioni_Device
             Counter3 = OpCodeArray.Count - 1
             'Comprime il file rimuovendo tutti i byte a FFh all'inizio e alla fine del file.
             If CompactFlag = True Then
-                Do Until Len(OpCodeArray(Counter2)) = 2 Or OpCodeArray(Counter2) = "--"
+                Do Until Len(OpCodeArray(Counter2)) = 2 And OpCodeArray(Counter2) <> "--"
                     Counter2 += 1
                 Loop
-                Do Until Len(OpCodeArray(Counter3)) = 2 Or OpCodeArray(Counter3) = "--"
+                Do Until Len(OpCodeArray(Counter3)) = 2 And OpCodeArray(Counter3) <> "--"
                     Counter3 -= 1
                 Loop
             End If

@@ -2357,7 +2357,7 @@ Uscita_Abort:
 
         ReDim tx(1)
 
-        Device_Ver = ReadVersion()
+        Device_Ver = ReadVersion_FromTimer()
         ' Cmd_EXIT is sent with a zero byte and repeated while the version read returns a version
         ' or RetStat is positive.
         Do While Device_Ver.BootVersion_Major <> "" Or RetStat > 0
@@ -2366,7 +2366,7 @@ Uscita_Abort:
             tx(1) = 0
 
             SendGetPacket(tx)
-            Device_Ver = ReadVersion()
+            Device_Ver = ReadVersion_FromTimer()
 
         Loop
 

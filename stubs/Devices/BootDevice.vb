@@ -3,8 +3,8 @@
 ''' program flash (ID and config words included), data EEPROM and an external I2C EEPROM kept as
 ''' real memory, loadable from Intel HEX files, answering the framed protocol (0F 0F, payload,
 ''' checksum, 04, with 05 escapes). Reads answer with the echo of the request, the data and a
-''' checksum; writes, erases and exit answer in the short form [cmd][-cmd]. After the exit to the
-''' application it stays silent. Not the real device.
+''' checksum; writes, erases and exit (00 00, or 0C) answer in the short form [cmd][-cmd]. After the
+''' exit to the application it stays silent. Not the real device.
 ''' </summary>
 Public Class BootDevice
 
@@ -157,6 +157,9 @@ Public Class BootDevice
                     I2CEeprom(address + i) = data(i)
                 Next
                 Return ShortReply(p(0))
+            Case &HC
+                InBootloader = False
+                Return ShortReply(&HC)
         End Select
         Return Nothing
     End Function
