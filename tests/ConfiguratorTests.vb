@@ -33,25 +33,37 @@ Public Class ConfiguratorSession
         Return Ui.ReadShared("M_Modo_Configuratore", "F_Device_Connesso") = "True"
     End Function
 
-    ''' <summary>Connects through the port box and the Connetti button, as a person does.</summary>
+    ''' <summary>Connected, the last operation over and the poll answered.</summary>
+    Public Function Idle() As Boolean
+        Return Connected() AndAlso Ui.Read(Main, "Panel_Pulsanti.Enabled") = "True" AndAlso Status() = "Dispositivo connesso" AndAlso
+            Ui.ReadShared("M_Modo_Configuratore", "F_Busy") = "False" AndAlso Ui.MessageText() Is Nothing
+    End Function
+
+    ''' <summary>Connects through the port box and the Connetti button, as a person does, and waits until the program is idle.</summary>
     Public Sub Connect()
-        If Connected() Then Return
-        Device.InBootloader = True
-        If Ui.Read(Main, "ConnettiToolStripButton.Text") = "Disconnetti" Then Ui.Click(Main, "ConnettiToolStripButton")
-        Ui.Write(Main, "Combo_SelCOM.Text", Line.Link)
-        Ui.Click(Main, "ConnettiToolStripButton")
-        Assert.True(ToolDomain.Until(Function() Connected() AndAlso Ui.Read(Main, "Panel_Pulsanti.Enabled") = "True", 60))
+        If Not Connected() Then
+            Device.InBootloader = True
+            If Ui.Read(Main, "ConnettiToolStripButton.Text") = "Disconnetti" Then Ui.Click(Main, "ConnettiToolStripButton")
+            ToolDomain.Until(Function() Ui.Read(Main, "ConnettiToolStripButton.Text") = "Connetti")
+            Ui.Write(Main, "Combo_SelCOM.Text", Line.Link)
+            Ui.Click(Main, "ConnettiToolStripButton")
+        End If
+        Assert.True(ToolDomain.Until(Function()
+                                         If Not Idle() Then Return False
+                                         Threading.Thread.Sleep(300)
+                                         Return Idle()
+                                     End Function, 60))
     End Sub
 
     Public Function Status() As String
         Return Ui.ReadShared("M_Modo_Configuratore", "Status_Message.Text")
     End Function
 
-    ''' <summary>Waits for a message box and answers it; returns its text.</summary>
-    Public Function Answer() As String
-        Assert.True(ToolDomain.Until(Function() Ui.MessageText() IsNot Nothing, 30), "no message box")
+    ''' <summary>Waits for a message box and answers it with a button; returns its text.</summary>
+    Public Function Answer(Optional button As Integer = 0) As String
+        Assert.True(ToolDomain.Until(Function() Ui.MessageText() IsNot Nothing, 60), "no message box")
         Dim text = Ui.MessageText()
-        Ui.CloseMessage()
+        Ui.CloseMessage(button)
         ToolDomain.Until(Function() Ui.MessageText() Is Nothing)
         Return text
     End Function
@@ -97,9 +109,10 @@ Public Class ConfiguratorTests
         Assert.Equal("2", Ui.Read("Dialog_SetOutput", "Combo_Sel_2.SelectedIndex"))
         Ui.Write("Dialog_SetOutput", "Combo_Sel_2.SelectedIndex", 7)
         Ui.Click("Dialog_SetOutput", "OK_Button")
-        Assert.True(ToolDomain.Until(Function() Device.Eeprom(&H11) = 7, 30))
+        Session.Connect()
+        Assert.Equal(CByte(7), Device.Eeprom(&H11))
         Dim sum = (Enumerable.Range(&H10, 3).Sum(Function(a) CInt(Device.Eeprom(a))) And &HFFFF) Xor &HFFFF
-        Assert.True(ToolDomain.Until(Function() Device.Eeprom(&H13) = sum >> 8 AndAlso Device.Eeprom(&H14) = (sum And &HFF), 30))
+        Assert.Equal({CByte(sum >> 8), CByte(sum And &HFF)}, {Device.Eeprom(&H13), Device.Eeprom(&H14)})
     End Sub
 
     <Fact>
@@ -116,11 +129,151 @@ Public Class ConfiguratorTests
     End Sub
 
     <Fact>
+    Public Sub A_silent_device_is_given_up_when_the_connection_is_cancelled()
+        Ui.Click(Main, "ConnettiToolStripButton")
+        Assert.True(ToolDomain.Until(Function() Ui.Read(Main, "ConnettiToolStripButton.Text") = "Connetti"))
+        Device.InBootloader = False
+        Ui.Click(Main, "ConnettiToolStripButton")
+        Assert.True(ToolDomain.Until(Function() Ui.ReadShared("M_Modo_Configuratore", "F_INIT_SYNC") = "True", 30))
+        Ui.Click(Main, "ConnettiToolStripButton")
+        Assert.True(ToolDomain.Until(Function() Session.Status() = "Connessione con il dispositivo interrotta"))
+        Assert.Equal("False", Ui.ReadShared("M_Modo_Configuratore", "_serialPort.IsOpen"))
+        Assert.False(Session.Connected())
+    End Sub
+
+    <Fact>
     Public Sub The_poll_notices_a_lost_device()
         Device.InBootloader = False
         Assert.Equal("La connessione con il dispositivo è stata persa.", Session.Answer())
         Assert.Equal("Connessione con il dispositivo interrotta", Session.Status())
         Assert.False(Session.Connected())
+    End Sub
+
+End Class
+
+''' <summary>MemoryControl_Form, opened with /mc once the device is connected.</summary>
+<Collection("Configurator")>
+Public Class MemoryControlTests
+
+    Private ReadOnly Session As ConfiguratorSession
+    Private ReadOnly Ui As Agent
+    Private ReadOnly Device As Devices.BootDevice
+    Private Const Memory As String = "MemoryControl_Form"
+
+    Public Sub New(session As ConfiguratorSession)
+        Me.Session = session
+        Ui = session.Ui
+        Device = session.Device
+        session.Connect()
+        Assert.True(ToolDomain.Until(Function() Ui.IsOpen(Memory)))
+    End Sub
+
+    ''' <summary>Brings the memory's tab to the front, as a click on its header does.</summary>
+    Private Sub Tab(area As String)
+        Ui.Write(Memory, "TabControl1_MemoryControl.SelectedIndex", If(area = "FLASH", 1, 2))
+    End Sub
+
+    Private Sub Range(area As String, start As String, [end] As String)
+        Tab(area)
+        Ui.Write(Memory, "RadioButton_" & area & "_AddressRange_Manual.Checked", True)
+        Ui.Write(Memory, "TextBox_" & area & "_StartAddress.Text", start)
+        Ui.Write(Memory, "TextBox_" & area & "_EndAddress.Text", [end])
+        Ui.Write(Memory, "RadioButton_" & area & "_WindowAbsAddress.Checked", True)
+    End Sub
+
+    Private Function Window(area As String) As String
+        Return Ui.Read(Memory, "RichTextBox_" & area & "_Device.Text")
+    End Function
+
+    ''' <summary>Takes the window's range for writing, as the Auto option does.</summary>
+    Private Sub Auto(area As String)
+        Ui.Write(Memory, "RadioButton_" & area & "_AddressRange_Manual.Checked", True)
+        Ui.Write(Memory, "RadioButton_" & area & "_AddessRange_Auto.Checked", True)
+    End Sub
+
+    <Fact>
+    Public Sub A_flash_read_is_shown_and_dumped_and_verify_tells_a_changed_device()
+        Assert.Contains("Serial Number = " & vbTab & vbTab & "74565", Ui.Read(Memory, "RichTextBox_DeviceInfo.Text"))
+        Range("FLASH", "007000", "00701F")
+        Ui.Click(Memory, "Button_FLASH_RangeRead")
+        Assert.True(ToolDomain.Until(Function() Window("FLASH").StartsWith("007000 49 54 30 30 31 45"), 30))
+        Dim dump = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(MemoryControlTests).Assembly.Location), "OUTS", "FLASH_Temp_Block.txt")
+        Assert.Equal(Window("FLASH"), IO.File.ReadAllText(dump).Replace(vbCr, ""))
+        Ui.Click(Memory, "Button_FLASH_RangeVerify")
+        Assert.Equal("Verified OK !", Session.Answer())
+        Device.Flash(&H7005) = 0
+        Ui.Click(Memory, "Button_FLASH_RangeVerify")
+        Assert.NotEqual("Verified OK !", Session.Answer())
+        Device.Flash(&H7005) = &H45
+    End Sub
+
+    <Fact>
+    Public Sub Flash_fill_erase_and_write_change_the_device_range_only()
+        Range("FLASH", "007040", "00707F")
+        Ui.Write(Memory, "TextBox_FLASH_FillValue.Text", "AA")
+        Ui.Click(Memory, "Button_FLASH_RangeFill")
+        Session.Answer()
+        Assert.Equal("Memory Range Filled OK !", Session.Answer())
+        Assert.All(Enumerable.Range(&H7040, 64), Sub(a) Assert.Equal(CByte(&HAA), Device.Flash(a)))
+        Ui.Click(Memory, "Button_FLASH_RangeErase")
+        Session.Answer()
+        Assert.Equal("Memory Range Erased OK !", Session.Answer())
+        Assert.False(Enumerable.Range(&H7040, 64).Any(Function(a) Device.Flash.ContainsKey(a) AndAlso Device.Flash(a) <> &HFF))
+        Auto("FLASH")
+        Ui.Write(Memory, "RichTextBox_FLASH_Device.Text", Window("FLASH").Replace(" FF", " 5A"))
+        Ui.Click(Memory, "Button_FLASH_RangeWrite")
+        Assert.Equal("Memory Range Written OK !", Session.Answer())
+        Assert.All(Enumerable.Range(&H7040, 64), Sub(a) Assert.Equal(CByte(&H5A), Device.Flash(a)))
+        Assert.Equal(CByte(&H49), Device.Flash(&H7000))
+    End Sub
+
+    <Fact>
+    Public Sub The_EEPROM_reads_its_full_range_and_fills_a_part_of_it()
+        Tab("EEPROM")
+        Ui.Click(Memory, "Button_EEPROM_DMFullRange")
+        Ui.Click(Memory, "Button_EEPROM_RangeRead")
+        Assert.True(ToolDomain.Until(Function() Window("EEPROM").Contains("000010 01 "), 30))
+        Assert.Equal(64, Window("EEPROM").Split(CChar(vbLf)).Length)
+        Range("EEPROM", "000040", "00004F")
+        Ui.Write(Memory, "TextBox_EEPROM_FillValue.Text", "33")
+        Ui.Click(Memory, "Button_EEPROM_RangeFill")
+        Session.Answer()
+        Assert.Equal("Memory Range Filled OK !", Session.Answer())
+        Assert.All(Enumerable.Range(&H40, 16), Sub(a) Assert.Equal(CByte(&H33), Device.Eeprom(a)))
+        Assert.False(Device.Eeprom.ContainsKey(&H50))
+    End Sub
+
+    <Fact>
+    Public Sub A_HEX_file_opens_into_a_tab_is_written_to_the_device_and_the_tab_saves_to_a_file()
+        Dim image As New SortedDictionary(Of Integer, Byte) From {{&HF00060, &H11}, {&HF00061, &H22}, {&HF00062, &H33}}
+        Dim file = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName() & ".hex")
+        IO.File.WriteAllText(file, Boot.BootPackage.IntelHex(image))
+        Range("EEPROM", "000060", "00006F")
+        Ui.Click(Memory, "ApriToolStripButton_EEPROM")
+        Assert.True(ToolDomain.Until(Function() Ui.IsOpen("DialogForm")))
+        Ui.Write(Memory, "OpenFileDialog1.fileNameComboBox.Text", file)
+        Ui.Click(Memory, "OpenFileDialog1.openSaveButton")
+        Assert.True(ToolDomain.Until(Function() Ui.Read(Memory, "RichTextBox_EEPROM_InputOutput.Text").StartsWith("000060 11 22 33 --")))
+        Ui.Click(Memory, "Button_EEPROM_FromInput")
+        Auto("EEPROM")
+        Ui.Click(Memory, "Button_EEPROM_RangeWrite")
+        Assert.Equal("Memory Range Written OK !", Session.Answer())
+        Assert.Equal(New Byte() {&H11, &H22, &H33}, {Device.Eeprom(&H60), Device.Eeprom(&H61), Device.Eeprom(&H62)})
+        Ui.Click(Memory, "SalvaToolStripButton_EEPROM")
+        Assert.True(ToolDomain.Until(Function() Ui.IsOpen("DialogForm")))
+        Ui.Click(Memory, "SaveFileDialog1.openSaveButton")
+        Assert.True(ToolDomain.Until(Function() Not Ui.IsOpen("DialogForm")))
+        Dim saved = Ui.Read(Memory, "SaveFileDialog1.FileName")
+        Assert.True(ToolDomain.Until(Function() IO.File.Exists(saved)))
+        Assert.Contains(":03006000112233", IO.File.ReadAllText(saved))
+    End Sub
+
+    <Fact>
+    Public Sub Exit_leaves_the_bootloader_and_the_device_goes_silent()
+        Tab("FLASH")
+        Ui.Click(Memory, "Button_FLASH_Exit")
+        Assert.True(ToolDomain.Until(Function() Not Device.InBootloader, 30))
+        Assert.Equal("La connessione con il dispositivo è stata persa.", Session.Answer())
     End Sub
 
 End Class

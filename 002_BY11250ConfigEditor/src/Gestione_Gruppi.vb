@@ -40,9 +40,10 @@ Module Gestione_Gruppi
         AppButton.BringToFront()
     End Sub
 
-    'Apre il dialogo del gruppo e scrive i valori confermati
+    'Apre il dialogo del gruppo e scrive i valori confermati; i pulsanti restano spenti finché non ha finito
     Public Sub Apri_Gruppo(ByVal sender As Object, ByVal e As EventArgs)
         Dim Comando() As String = Split(CStr(sender.Tag), "#")
+        ButtonsPanel.Enabled = False
         Leggi_Parametri()
         Select Case Comando(0)
             Case Gruppo_Ingressi
@@ -93,6 +94,7 @@ Module Gestione_Gruppi
         End Select
         Leggi_Parametri()
         Aggiorna_Griglie()
+        ButtonsPanel.Enabled = True
     End Sub
 
     Private Function Indice_Parametro(ByVal Gruppo As String, ByVal Chiave As String) As Integer

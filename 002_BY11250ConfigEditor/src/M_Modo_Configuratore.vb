@@ -870,7 +870,7 @@ Uscita_Senza_Fine:
         ReDim TX_Buffer(5)
         w_Address = Address
 
-        For r = 0 To rows.Count - 1
+        For r = 0 To CInt(Math.Min(rows.Count - 1, h_Address - Address))
 
             If rows(r) <> "--" Then
                 singleByte = CByte(CUInt("&H" & rows(r)))
