@@ -6,6 +6,8 @@
 #   ./start.sh BY11250_Instrument     BY11250 Modbus stand-in (node 1) on /dev/ttyUSB1
 #   ./start.sh Modbus_Communicator    the same
 #   ./start.sh GSM_Commander          GSM modem stand-in on /dev/ttyUSB2
+#   ./start.sh BY11250_Config_Editor /lang=it /mode=config [/mc]
+#                                     the bootloader stand-in on /dev/ttyUSB0 (edit mode needs none)
 # The pairs end when the program ends.
 set -eu
 here=$(cd "$(dirname "$0")" && pwd)

@@ -278,4 +278,17 @@ Public Class MemoryControlTests
 
 End Class
 
+''' <summary>The frames the configurator sends: 0F 0F, payload and checksum with 05 escapes, 04.</summary>
+Public Class FramingTests
+
+    <Theory>
+    <InlineData(New Byte() {0, 2}, New Byte() {15, 15, 0, 2, 254, 4})>
+    <InlineData(New Byte() {1, 2, 15, 4, 5}, New Byte() {15, 15, 1, 2, 5, 15, 5, 4, 5, 5, 229, 4})>
+    <InlineData(New Byte() {251}, New Byte() {15, 15, 251, 5, 5, 4})>
+    Public Sub Payload_and_checksum_are_escaped_between_the_header_and_the_end(payload As Byte(), frame As Byte())
+        Assert.Equal(frame, CType(BY11250_Config_Editor.M_Modo_Configuratore.BuildTxPacket(payload), Byte()))
+    End Sub
+
+End Class
+
 End Namespace

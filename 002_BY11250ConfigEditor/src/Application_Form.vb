@@ -8,7 +8,7 @@ Public Class Application_Form
     Private Sub Application_Form_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         ButtonsPanel = Panel_Pulsanti
         Me.Controls.Add(Prepara_Griglie())
-        Me.Controls("GTabControl_Valori").BringToFront()
+        Me.Controls("TabControl_Valori").BringToFront()
         Array.Clear(Virtual_FlashMemory, 0, Virtual_FlashMemory.Length)
         Array.Clear(Virtual_EEpromMemory, 0, Virtual_EEpromMemory.Length)
         If Setup_Resources() = False Then Exit Sub

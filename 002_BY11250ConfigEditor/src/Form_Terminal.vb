@@ -36,7 +36,7 @@ Public Class Form_Terminal
 
         ButtonsPanel = Panel_Pulsanti
         Me.Controls.Add(Prepara_Griglie())
-        Me.Controls("GTabControl_Valori").BringToFront()
+        Me.Controls("TabControl_Valori").BringToFront()
         If Setup_Resources() = False Then Exit Sub
         Prepara_Pulsanti()
         ButtonsPanel.Enabled = False

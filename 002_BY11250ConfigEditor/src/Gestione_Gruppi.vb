@@ -140,9 +140,9 @@ Module Gestione_Gruppi
         Next
     End Sub
 
-    'Crea le due griglie in una GTabControl
-    Public Function Prepara_Griglie() As GTabControl
-        Dim Schede As New GTabControl With {.Name = "GTabControl_Valori", .Dock = DockStyle.Fill}
+    'Crea le due griglie in una TabControlDnD
+    Public Function Prepara_Griglie() As TabControlDnD
+        Dim Schede As New TabControlDnD With {.Name = "TabControl_Valori", .Dock = DockStyle.Fill}
         Griglia_Parametri = Nuova_Griglia("DGV_Parametri", {"Gruppo", "Chiave", "Descrizione", "Valore", "Min", "Max"})
         Griglia_Risorse = Nuova_Griglia("DGV_Risorse", {"Gruppo", "Chiave", "Titolo", "Testo"})
         For Each Griglia As DataGridView In {Griglia_Parametri, Griglia_Risorse}
