@@ -219,6 +219,7 @@ Public Class MemoryControlTests
         Session.Answer()
         Assert.Equal("Memory Range Erased OK !", Session.Answer())
         Assert.False(Enumerable.Range(&H7040, 64).Any(Function(a) Device.Flash.ContainsKey(a) AndAlso Device.Flash(a) <> &HFF))
+        Assert.True(ToolDomain.Until(Function() Window("FLASH").StartsWith("007040 FF FF")))
         Auto("FLASH")
         Ui.Write(Memory, "RichTextBox_FLASH_Device.Text", Window("FLASH").Replace(" FF", " 5A"))
         Ui.Click(Memory, "Button_FLASH_RangeWrite")
