@@ -25,15 +25,6 @@ Public Class BootSession
         Return path
     End Function
 
-    ''' <summary>Waits for a message box and answers it with a button; returns its text.</summary>
-    Public Function Answer(Optional button As Integer = 0) As String
-        Assert.True(ToolDomain.Until(Function() Ui.MessageText() IsNot Nothing, 30), "no message box")
-        Dim text = Ui.MessageText()
-        Ui.CloseMessage(button)
-        ToolDomain.Until(Function() Ui.MessageText() Is Nothing)
-        Return text
-    End Function
-
     ''' <summary>Opens a package through the file picture and its dialog, as a person does.</summary>
     Public Sub Open(path As String)
         Ui.Post(Main, "File_PictureBox_Click", "File_PictureBox")

@@ -59,14 +59,6 @@ Public Class ConfiguratorSession
         Return Ui.ReadShared("M_Modo_Configuratore", "Status_Message.Text")
     End Function
 
-    ''' <summary>Waits for a message box and answers it with a button; returns its text.</summary>
-    Public Function Answer(Optional button As Integer = 0) As String
-        Assert.True(ToolDomain.Until(Function() Ui.MessageText() IsNot Nothing, 60), "no message box")
-        Dim text = Ui.MessageText()
-        Ui.CloseMessage(button)
-        ToolDomain.Until(Function() Ui.MessageText() Is Nothing)
-        Return text
-    End Function
 End Class
 
 <CollectionDefinition("Configurator")>

@@ -8,11 +8,8 @@ Public Class GsmSession
     Public Const Main As String = "Form_GSM_Commander"
 
     ''' <summary>Waits for a message box, checks its text and answers it.</summary>
-    Public Sub Answer(expected As String)
-        Assert.True(ToolDomain.Until(Function() Ui.MessageText() IsNot Nothing), "no message box")
-        Assert.StartsWith(expected, Ui.MessageText())
-        Ui.CloseMessage()
-        ToolDomain.Until(Function() Ui.MessageText() Is Nothing)
+    Public Overloads Sub Answer(expected As String)
+        Assert.StartsWith(expected, Answer(seconds:=15))
     End Sub
 
     ''' <summary>Types a PIN in Form_EnterPIN and confirms it.</summary>

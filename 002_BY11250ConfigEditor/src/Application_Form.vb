@@ -9,8 +9,6 @@ Public Class Application_Form
         ButtonsPanel = Panel_Pulsanti
         Me.Controls.Add(Prepara_Griglie())
         Me.Controls("TabControl_Valori").BringToFront()
-        Array.Clear(Virtual_FlashMemory, 0, Virtual_FlashMemory.Length)
-        Array.Clear(Virtual_EEpromMemory, 0, Virtual_EEpromMemory.Length)
         If Setup_Resources() = False Then Exit Sub
         Prepara_Pulsanti()
         Leggi_Parametri()

@@ -92,7 +92,6 @@ Module Gestione_Gruppi
                 Dialogo.Messaggio = Testo_Da_RisorsaDevice(Application_Resources(CInt(Comando(1))))
                 Dialogo.ShowDialog()
         End Select
-        Leggi_Parametri()
         Aggiorna_Griglie()
         ButtonsPanel.Enabled = True
     End Sub
