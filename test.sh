@@ -31,9 +31,12 @@ cd tests/bin
 # native state. A run is over when its runner prints its summary. The config editor's start
 # cases run one a runner: the program ends the process once its message box closes, and two
 # programs' message boxes in one process do not mix.
-Xvfb :97 -screen 0 1280x1024x24 >/dev/null 2>&1 &
+# One X server for every runner: without -noreset it resets whenever a runner ends, and a runner
+# that connects while it resets cannot open the display.
+Xvfb :97 -noreset -screen 0 1280x1024x24 >/dev/null 2>&1 &
 xpid=$!
 trap 'kill $xpid 2>/dev/null' EXIT
+for _ in $(seq 30); do [ -S /tmp/.X11-unix/X97 ] && break; sleep 1; done
 passed=0; failed=0
 starts=$(sed -n 's/.*Public Sub \(Starting_[A-Za-z_]*\)().*/EditorStart.EditorStartTests.\1/p' ../EditorStartTests.vb)
 for part in Launcher Gsm Modbus Instrument Communicator Boot Editor Configurator $starts; do
