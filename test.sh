@@ -31,8 +31,7 @@ cd tests/bin
 # native state. A run is over when its runner prints its summary. The config editor's start
 # cases run one a runner: the program ends the process once its message box closes, and two
 # programs' message boxes in one process do not mix.
-# One X server for every runner: without -noreset it resets whenever a runner ends, and a runner
-# that connects while it resets cannot open the display.
+# One X server for every runner, kept from resetting each time a runner ends.
 Xvfb :97 -noreset -screen 0 1280x1024x24 >/dev/null 2>&1 &
 xpid=$!
 trap 'kill $xpid 2>/dev/null' EXIT
@@ -42,15 +41,18 @@ starts=$(sed -n 's/.*Public Sub \(Starting_[A-Za-z_]*\)().*/EditorStart.EditorSt
 for part in Launcher Gsm Modbus Instrument Communicator Boot Editor Configurator $starts; do
   log=$(mktemp)  # kept as tests/bin/PART.log, stack traces included
   filter="-namespace Tests.$part"; case $part in *.*) filter="-method Tests.$part";; esac
-  DISPLAY=:97 MONO_IOMAP=all LD_PRELOAD="$PWD/../../bin/libptyioctl.so" \
-    mono --debug "$runner" Tests.dll -noshadow -appdomains denied $filter >"$log" 2>&1 &
-  tpid=$!
-  for _ in $(seq 1200); do
-    grep -q 'Total: [0-9]*, Errors' "$log" && break
-    kill -0 $tpid 2>/dev/null || break
-    sleep 1
+  for try in 1 2; do  # a runner that could not reach the X server runs once more
+    DISPLAY=:97 MONO_IOMAP=all LD_PRELOAD="$PWD/../../bin/libptyioctl.so" \
+      mono --debug "$runner" Tests.dll -noshadow -appdomains denied $filter >"$log" 2>&1 &
+    tpid=$!
+    for _ in $(seq 1200); do
+      grep -q 'Total: [0-9]*, Errors' "$log" && break
+      kill -0 $tpid 2>/dev/null || break
+      sleep 1
+    done
+    sleep 1; { pkill -9 -P $tpid; kill -9 $tpid; wait $tpid; } 2>/dev/null || true
+    grep -q 'Could not open display' "$log" || break
   done
-  sleep 1; { pkill -9 -P $tpid; kill -9 $tpid; wait $tpid; } 2>/dev/null || true
   grep -v '^ *at \|^\s*$\|GLib\|X locale\|^===\|xUnit.net Console' "$log"
   line=$(grep -o 'Total: [0-9]*, Errors: [0-9]*, Failed: [0-9]*' "$log" | tail -1)
   mv -f "$log" "$part.log"
