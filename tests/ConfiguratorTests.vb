@@ -115,6 +115,7 @@ Public Class ConfiguratorTests
         Ui.Write("Dialog_SetSMS", "RichTextBox_SMS.Text", "FINE IT001E12345678")
         Ui.Click("Dialog_SetSMS", "OK_Button")
         Assert.True(ToolDomain.Until(Function() Not Ui.IsOpen("Dialog_SetSMS"), 60))
+        Session.Connect()
         Dim stored = Text.Encoding.ASCII.GetString(Enumerable.Range(&H7200, 140).Select(Function(a) Device.Flash(a)).ToArray())
         Assert.Equal("FINE >P<>E<".PadRight(140), stored)
         Assert.Equal(CByte(&H49), Device.Flash(&H7100))
