@@ -25,9 +25,7 @@ Public Class EditorFormatTests
 
     Private Function MapError(text As String) As String
         Ui.PostShared(Main, "_MAIN_Application", "Mappa_Risorse", text)
-        Assert.True(ToolDomain.Until(Function() Ui.MessageText() IsNot Nothing))
-        Dim message = Ui.MessageText()
-        Ui.CloseMessage()
+        Dim message = Session.Tool.Answer(seconds:=15)
         Assert.True(ToolDomain.Until(Function() Ui.Posted() IsNot Nothing))
         Assert.Equal(False, Ui.Posted())
         Return message

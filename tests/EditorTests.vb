@@ -104,10 +104,7 @@ Public Class EditorTests
         Assert.True(OpenDialog("AppButton_INGRESSI_2", "Dialog_SetInput"))
         Ui.Write("Dialog_SetInput", "TB_DelayOff_Input.Text", "601")
         Ui.Click("Dialog_SetInput", "OK_Button")
-        Assert.True(ToolDomain.Until(Function() Ui.MessageText() IsNot Nothing))
-        Assert.Contains("max=600", Ui.MessageText())
-        Ui.CloseMessage()
-        Assert.True(ToolDomain.Until(Function() Ui.MessageText() Is Nothing))
+        Assert.Contains("max=600", Session.Tool.Answer(seconds:=15))
         Assert.Equal(New Byte() {0, 7}, Eeprom(7, 2))
     End Sub
 
@@ -126,9 +123,7 @@ Public Class EditorTests
         Assert.True(OpenDialog("AppButton_SOGLIE", "Dialog_SetSoglie"))
         Ui.Write("Dialog_SetSoglie", "TB_DelaySogliaW.Text", "700")
         Ui.Post("Dialog_SetSoglie", "TB_DelaySogliaW_Validated", "TB_DelaySogliaW")
-        Assert.True(ToolDomain.Until(Function() Ui.MessageText() IsNot Nothing))
-        Assert.Equal("Valore oltre il limite (min=0, max=600). Annullato.", Ui.MessageText())
-        Ui.CloseMessage()
+        Assert.Equal("Valore oltre il limite (min=0, max=600). Annullato.", Session.Tool.Answer(seconds:=15))
         Assert.True(ToolDomain.Until(Function() Ui.Read("Dialog_SetSoglie", "TB_DelaySogliaW.Text") = "0"))
         Ui.Write("Dialog_SetSoglie", "TB_SogliaAltaW_ON.Text", "500")
         Ui.Handle("Dialog_SetSoglie", "TB_SogliaAltaW_ON_Validated", "TB_SogliaAltaW_ON")
@@ -165,9 +160,7 @@ Public Class EditorTests
         Assert.Equal("4", Value("SelModeRel1"))
         Assert.Equal("IT001E12345678", Ui.Cell(Main, "DGV_Risorse", "Testo", 0))
         Ui.PostShared(Main, "Application_Form", "Apri_Immagine", Session.File("rotto.hex", ":0200000400F00A" & vbCrLf & ":03001000010200EB" & vbCrLf & ":00000001FF" & vbCrLf))
-        Assert.True(ToolDomain.Until(Function() Ui.MessageText() IsNot Nothing))
-        Assert.Contains("non è un'immagine valida", Ui.MessageText())
-        Ui.CloseMessage()
+        Assert.Contains("non è un'immagine valida", Session.Tool.Answer(seconds:=15))
         Assert.Equal("4", Value("SelModeRel1"))
     End Sub
 

@@ -87,9 +87,7 @@ Public Class InstrumentTests
         S.Slave.Registers(512) = 11251
         Try
             S.Go()
-            Assert.True(ToolDomain.Until(Function() S.Ui.MessageText() IsNot Nothing))
-            Assert.Equal("Lo strumento connesso non è BY11250", S.Ui.MessageText())
-            S.Ui.CloseMessage()
+            Assert.Equal("Lo strumento connesso non è BY11250", S.Answer(seconds:=15))
             Assert.True(ToolDomain.Until(Function() Not S.Polling()))
         Finally
             S.Slave.Registers(512) = 11250
