@@ -21,7 +21,7 @@ Public Module BootPackage
         Put(image, &HF02, ProductID And &HFF, ProductID >> 8)          ' NativeProductID
         Put(image, &HF04, ProductID And &HFF, ProductID >> 8)          ' CurrentProductID
         Put(image, &HF06, 1, 0)                                         ' ManufID
-        Put(image, &HF08, 1, version, 2, 3, 6, 24)                      ' Model, Version, Revision, day, month, year
+        Put(image, &HF08, 1, version, 2, 15, 6, 24)                     ' Model, Version, Revision, day, month, year
         Put(image, &HF0E, 1, 0)                                         ' I2CEESize 256 (big-endian)
         Put(image, &HF10, 16, 2, 0)                                     ' I2CEEWRPageSize, BOOT 2.00
         For a = 0 To &HFF

@@ -72,7 +72,7 @@ Public Class BootSession
         Ui.Write("Form_SceltaUpdate", mode & ".Checked", True)
         Ui.Click("Form_SceltaUpdate", "BTN_Ok")
         Assert.True(ToolDomain.Until(Function() Status() = "Device disconnected."), Ui.MessageText())
-        Ui.Post(Main, "Device_CPU_Picture_Click", "Device_CPU_Picture")
+        Ui.Mouse(Main, "Device_CPU_Picture")
         Do
             Assert.True(ToolDomain.Until(Function() Ui.MessageText() IsNot Nothing, 30), "no message box")
             Dim text = Ui.MessageText()
@@ -124,11 +124,16 @@ Public Class BootTests
         Assert.Equal("True", S.Ui.Read("Form_SceltaUpdate", "RB_ProgMem_DataMem_I2C.Checked"))
         S.Ui.Click("Form_SceltaUpdate", "BTN_Ok")
         Assert.True(ToolDomain.Until(Function() S.Status() = "Device disconnected."))
-        S.Ui.Post(Main, "Device_CPU_Picture_Click", "Device_CPU_Picture")
+        S.Ui.Mouse(Main, "Device_CPU_Picture")
         Assert.Contains("The Version of the application in the device is different (1)", S.Answer(0))
         Assert.Equal("Do you want to back up the device? (highly recommended)", S.Answer(1))
         Assert.True(ToolDomain.Until(Function() S.Status() = "Device ready."))
         Assert.Equal("12345", S.Ui.Cell(Main, "DGrid_Device", "AppInfo_Value", 0))
+        ' Built on the 15th: a day above 12 is a day on any culture.
+        For Each grid In {"DGrid_File", "DGrid_Device"}
+            Assert.Equal("Date", S.Ui.Cell(Main, grid, "AppInfo_Text", 6))
+            Assert.Equal(Format(New Date(2024, 6, 15), "d"), S.Ui.Cell(Main, grid, "AppInfo_Value", 6))
+        Next
     End Sub
 
     <Theory>
@@ -178,6 +183,8 @@ Public Class BootTests
         Assert.Contains("FW_Backups", saved)
         Dim backup = IO.File.ReadAllText(saved)
         Assert.Contains(IntelHex(I2CImage(1)).Split({vbCrLf}, StringSplitOptions.None)(1), backup)
+        Assert.Contains("<BootAdrRangeLow>000000</BootAdrRangeLow>", backup)
+        Assert.Contains("<BootAdrRangeHigh>0003FF</BootAdrRangeHigh>", backup)
         Dim folder = IO.Path.GetDirectoryName(GetType(BootTests).Assembly.Location)
         Assert.True(IO.File.Exists(IO.Path.Combine(folder, "HEX", "CPU_EXPORT_HEX.hex")))
         Assert.True(IO.File.Exists(IO.Path.Combine(folder, "HEX", "I2CEE_EXPORT_HEX.hex")))
@@ -199,9 +206,9 @@ Public Class BootTests
         S.Device.InBootloader = False
         Assert.Equal("LOST Connection !", S.Answer())
         Assert.True(ToolDomain.Until(Function() S.Status() = "Device disconnected."))
-        S.Ui.Post(Main, "Device_CPU_Picture_Click", "Device_CPU_Picture")
+        S.Ui.Mouse(Main, "Device_CPU_Picture")
         Assert.True(ToolDomain.Until(Function() S.Status() = "Try to connect..."))
-        S.Ui.Post(Main, "Device_CPU_Picture_Click", "Device_CPU_Picture")
+        S.Ui.Mouse(Main, "Device_CPU_Picture")
         Assert.True(ToolDomain.Until(Function() S.Status() = "Device disconnected."))
         Assert.Equal("False", S.Ui.ReadShared("DichiarazioniPubbliche", "F_Device_Connesso"))
     End Sub
@@ -215,7 +222,7 @@ Public Class BootTests
         Assert.True(ToolDomain.Until(Function() S.Ui.IsOpen("Form_SceltaUpdate")))
         S.Ui.Click("Form_SceltaUpdate", "BTN_Ok")
         Assert.True(ToolDomain.Until(Function() S.Status() = "Device disconnected."))
-        S.Ui.Post(Main, "Device_CPU_Picture_Click", "Device_CPU_Picture")
+        S.Ui.Mouse(Main, "Device_CPU_Picture")
         Assert.Equal("Product Code wrong. The connected device isn't designed for the <11250> application.", S.Answer())
         Assert.True(ToolDomain.Until(Function() S.Status() = "Device disconnected."))
     End Sub

@@ -545,10 +545,9 @@ Partial Public Class Form_Boot_18F
             DGrid_File("AppInfo_Text", Idx).Value = "Date"
 
             Dim Data As Date
-            ' The "day-month-year" string is converted to Date through the current culture. A day
-            ' such as 31 in a 30-day month passes the checks above and fails here rather than at
-            ' uscita.
-            Data = NomeFile & "-" & Aux_Month & "-" & Aux_Year
+            ' A day such as 31 in a 30-day month passes the checks above and fails here rather
+            ' than at uscita.
+            Data = New Date(Globalization.CultureInfo.CurrentCulture.Calendar.ToFourDigitYear(Aux_Year), Aux_Month, NomeFile)
 
             DGrid_File("AppInfo_Value", Idx).Value = Format(Data, "d")
             Idx += 1

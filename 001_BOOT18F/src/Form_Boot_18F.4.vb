@@ -529,9 +529,9 @@ Partial Public Class Form_Boot_18F
                         F_App_Device_Valida = False
                         DGrid_Device.Item("AppInfo_Value", CPU_ID).Value = "INVALID"
                     Else
-                        ' The string is built day-month-year. For example, day 5, month 3 and year
-                        ' 21 give "5-3-21", and Format "d" then shows it as a short date.
-                        NewDate = MEM_Date & "-" & MEM_Rev & "-" & MEM_Ver
+                        ' For example, day 5, month 3 and year 21 give 5 March 2021, and Format "d"
+                        ' then shows it as a short date.
+                        NewDate = New Date(Globalization.CultureInfo.CurrentCulture.Calendar.ToFourDigitYear(MEM_Ver), MEM_Rev, MEM_Date)
                         DGrid_Device.Item("AppInfo_Value", CPU_ID).Value = Format(NewDate, "d")
                     End If
 

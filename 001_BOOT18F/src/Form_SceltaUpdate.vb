@@ -87,6 +87,7 @@ Public Class Form_SceltaUpdate
     Private Sub BTN_Ok_Click(ByVal sender As System.Object, _
                              ByVal e As System.EventArgs) Handles BTN_Ok.Click
         ' The choice stays in UpdateMode after the form closes.
+        Me.Close()
         Me.Dispose()
     End Sub
 

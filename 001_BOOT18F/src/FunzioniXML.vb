@@ -385,9 +385,9 @@ Module FunzioniXML
         XML_AggiungiElemento(XmlFileDoc, "BOOTSPEC", "BOOTVersion_Minor", _
                              BOOTVersion_Minor)
         XML_AggiungiElemento(XmlFileDoc, "BOOTSPEC", "BootAdrRangeLow", _
-                             Dec2Hex(Val(BootAdrRangeLow), 6))
+                             Dec2Hex(Val("&H" & BootAdrRangeLow), 6))
         XML_AggiungiElemento(XmlFileDoc, "BOOTSPEC", "BootAdrRangeHigh", _
-                             Dec2Hex(Val(BootAdrRangeHigh), 6))
+                             Dec2Hex(Val("&H" & BootAdrRangeHigh), 6))
         XML_AggiungiElemento(XmlFileDoc, "COMMUNICATION", "PortName", _
                              CommPort)
         XML_AggiungiElemento(XmlFileDoc, "COMMUNICATION", "BitRate", _
