@@ -85,6 +85,21 @@ Public Class EditorTests
     End Sub
 
     <Fact>
+    Public Sub A_click_on_a_tab_header_shows_that_tab_and_a_drag_onto_another_reorders_them()
+        Const Tabs = "TabControl_Valori.TabPages."
+        Ui.Mouse(Main, Tabs & "1")
+        Assert.True(ToolDomain.Until(Function() Ui.Read(Main, "TabControl_Valori.SelectedTab.Text") = "Risorse"))
+        Assert.Equal("Parametri", Ui.Read(Main, Tabs & "0.Text"))
+        Ui.Mouse(Main, Tabs & "0")
+        Assert.True(ToolDomain.Until(Function() Ui.Read(Main, "TabControl_Valori.SelectedTab.Text") = "Parametri"))
+        Ui.Mouse(Main, Tabs & "0", Tabs & "1")
+        Assert.True(ToolDomain.Until(Function() Ui.Read(Main, Tabs & "0.Text") = "Risorse"))
+        Assert.Equal("Parametri", Ui.Read(Main, "TabControl_Valori.SelectedTab.Text"))
+        Ui.Mouse(Main, Tabs & "1", Tabs & "0")
+        Assert.True(ToolDomain.Until(Function() Ui.Read(Main, Tabs & "0.Text") = "Parametri"))
+    End Sub
+
+    <Fact>
     Public Sub An_input_dialog_shows_the_image_values_and_writes_the_confirmed_ones_with_the_group_checksum()
         Assert.True(OpenDialog("AppButton_INGRESSI_1", "Dialog_SetInput"))
         Assert.Equal("25", Ui.Read("Dialog_SetInput", "TB_DelayOn_Input.Text"))

@@ -200,8 +200,11 @@ Public Class GsmCommanderTests
         S.Ui.Click(Main, "Button_FactoryConfig")
         S.Answer("Factory Defined Configuration command executed")
         Assert.Equal("SM", S.Modem.Storage)
-        Assert.True(ToolDomain.Until(Function() Not S.Connected()))
-        S.Connect()
+        ' Polling goes on: the next signal read shows the modem's new level.
+        S.Modem.Rssi = 25
+        Assert.True(ToolDomain.Until(Function() S.Ui.Read(Main, "ProgressBar_Level.Value") = "25"))
+        S.Modem.Rssi = 18
+        Assert.True(ToolDomain.Until(Function() S.Ui.Read(Main, "ProgressBar_Level.Value") = "18"))
         S.Ui.Click(Main, "Button_ReadCurrentPhoneBook")
         Assert.True(ToolDomain.Until(Function() S.Ui.Read(Main, "RichTextBox_ReadPhoneBook.Text").Contains("Service")))
         Dim lines = S.Ui.Read(Main, "RichTextBox_ReadPhoneBook.Text").Split({vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries)

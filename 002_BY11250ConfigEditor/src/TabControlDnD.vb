@@ -10,12 +10,12 @@ Public Class TabControlDnD
         MyBase.New()
     End Sub
     Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
+        MyBase.OnMouseDown(e)
         If e.Button = MouseButtons.Left AndAlso SelectedTab IsNot Nothing AndAlso Not GetTabRect(SelectedIndex).IsEmpty Then
-            ' The drag source is the tab selected at press time. Only a left press with a visible
-            ' header starts a drag.
+            ' The drag source is the tab the press selects. Only a left press with a visible header
+            ' starts a drag.
             _SourceTabPage = SelectedTab
         End If
-        MyBase.OnMouseDown(e)
     End Sub
     Protected Overrides Sub OnMouseMove(ByVal e As MouseEventArgs)
         If e.Button = MouseButtons.Left AndAlso _SourceTabPage IsNot Nothing Then

@@ -1775,6 +1775,7 @@ Fine:
                 ElseIf Risposta.Contains("OK") Then
                     'comando trasmesso correttamente
                     MsgBox("Factory Defined Configuration command executed")
+                    ret_val = 1
                     GoTo Fine
                 End If
             End If
