@@ -68,13 +68,19 @@ Public Class CommunicatorTests
     End Sub
 
     <Fact>
-    Public Sub WRITE_sends_the_prog_values_with_function_06_once_product_model_and_version_match()
+    Public Sub WRITE_sends_the_typed_prog_values_with_function_06_once_product_model_and_version_match()
         S.OpenTables()
+        If S.Ui.Read(Soglie, "F_Richiesta_Connessione") = "True" Then S.Ui.Click(Soglie, "GO_STOP")
+        Assert.True(ToolDomain.Until(Function() S.Ui.Read(Soglie, "F_Richiesta_Connessione") = "False"))
+        Assert.False(S.Ui.Type(Soglie, "DGrid_Registers", "Register_ProgVal", 0, "1"), "typed with no device matched")
         S.Go(Misure)
         S.Go(Soglie)
         Assert.True(ToolDomain.Until(Function() S.Ui.Read(Soglie, "Button_Write.Enabled") = "True"))
-        S.Ui.SetCell(Soglie, "DGrid_Registers", "Register_ProgVal", 0, "2500")
-        S.Ui.SetCell(Soglie, "DGrid_Registers", "Register_ProgVal", 6, "0.950")
+        ' The letter and the second dot are refused as they are typed.
+        Assert.True(S.Ui.Type(Soglie, "DGrid_Registers", "Register_ProgVal", 0, "25x00"), "the cell takes no typing")
+        Assert.True(ToolDomain.Until(Function() S.Ui.Cell(Soglie, "DGrid_Registers", "Register_ProgVal", 0) = "2500"))
+        Assert.True(S.Ui.Type(Soglie, "DGrid_Registers", "Register_ProgVal", 6, "0.9.50"))
+        Assert.True(ToolDomain.Until(Function() S.Ui.Cell(Soglie, "DGrid_Registers", "Register_ProgVal", 6) = "0.950"))
         S.Ui.Click(Soglie, "Button_Write")
         Assert.True(ToolDomain.Until(Function() S.Slave.Registers(261) = 2500 AndAlso S.Slave.Registers(269) = 950))
         Assert.True(ToolDomain.Until(Function() Read(Soglie, 0) = "2500"))

@@ -178,17 +178,17 @@ Partial Public Class Form_BY11250
                     Case K_Addr_ModelloVersione
                         ' The high byte goes to the first field and the low byte to the second.
                         ' For example, 515 (&H0203) gives 2 and 3.
-                        Modello = Registri(I).Valore / 256.0R
+                        Modello = Registri(I).Valore \ 256
                         Versione = (Registri(I).Valore) And &HFF
                     Case K_Addr_RevisioneGiorno
                         ' Same byte layout as Modello and Versione.
-                        Revisione = CInt(Registri(I).Valore / 256.0R)
+                        Revisione = CInt(Registri(I).Valore \ 256)
                         Giorno = (Registri(I).Valore) And &HFF
                     Case K_Addr_MeseAnno
-                        Mese = CInt(Registri(I).Valore / 256.0R)
+                        Mese = CInt(Registri(I).Valore \ 256)
                         Anno = (Registri(I).Valore) And &HFF
                     Case K_Addr_Bootloader
-                        BootMajor = CInt(Registri(I).Valore / 256.0R)
+                        BootMajor = CInt(Registri(I).Valore \ 256)
                         BootMinor = (Registri(I).Valore) And &HFF
                     Case K_Addr_T1_Attiva
                         T1_Attiva = Registri(I).Valore * 65536.0R

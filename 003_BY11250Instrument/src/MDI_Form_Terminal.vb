@@ -171,6 +171,9 @@ Public Class MDI_Form_Terminal
 
         '
         GO_STOP.Enabled = True
+        ' Mono: the tool strip keeps the mouse captured while its click runs, so during polling no
+        ' click would reach any other control (the caption bar's close among them).
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then GO_STOP.Owner.Capture = False
         '
         If F_Device_Connesso Then Set_Connessione_User() Else Set_Disconnessione_User()
         '

@@ -2626,6 +2626,12 @@ Disconnessione:
             If F_EXIST_WR Then
                 ' Runs only when a Prog Value column exists, since the lines below address it by
                 ' name.
+                ' Mono edits no cell of a read-only column, whatever the cell's own ReadOnly: there
+                ' the column's flag goes to its cells, as Windows moves it once a cell is made writable.
+                If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso griglia.Columns("Register_ProgVal").ReadOnly Then
+                    For Each Riga As DataGridViewRow In griglia.Rows : Riga.Cells("Register_ProgVal").ReadOnly = True : Next
+                    griglia.Columns("Register_ProgVal").ReadOnly = False
+                End If
                 For RowIndex = 0 To TabellaRegistri(Me.Tag).Registri.Count - 1
                     ' Writing needs F_ABILITA_WR, meaning product, model and version all matched.
                     ' Without it every Prog Value cell is cleared and locked, and the Write button

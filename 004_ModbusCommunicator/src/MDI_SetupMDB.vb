@@ -258,6 +258,9 @@ Public Class MDI_SetupMDB
             ' Altezza_Controlli is 50, so each polling pass is followed by a 50 ms pause.
             Threading.Thread.Sleep(Altezza_Controlli)
         Loop
+        ' Mono: the DoEvents above takes the quit message that closing the main form posts (Windows
+        ' posts it again), and one posted to the closed form is dropped: it is posted anew.
+        If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso Me.IsDisposed Then My.Application.ApplicationContext.MainForm = Nothing : Application.ExitThread()
 
         Pannello_Comandi.Visible = True
 
