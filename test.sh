@@ -3,7 +3,7 @@
 set -euo pipefail
 cd "$(dirname "$0")"
 need=""
-for p in mono-runtime mono-devel libmono-system-windows-forms4.0-cil xvfb socat gcc procps; do
+for p in mono-runtime mono-devel libmono-system-windows-forms4.0-cil xvfb xdotool socat gcc procps; do
   dpkg -s "$p" >/dev/null 2>&1 || need="$need $p"
 done
 if [ -n "$need" ]; then
@@ -30,7 +30,8 @@ cd tests/bin
 # test process, which Mono does not end at exit, and two of them in one process would share
 # native state. A run is over when its runner prints its summary. The config editor's start
 # cases run one a runner: the program ends the process once its message box closes, and two
-# programs' message boxes in one process do not mix.
+# programs' message boxes in one process do not mix. So does each closing case: the program ends,
+# and the Instrument's End ends the process, which is what that case waits for.
 # One X server for every runner, kept from resetting each time a runner ends.
 Xvfb :97 -noreset -screen 0 1280x1024x24 >/dev/null 2>&1 &
 xpid=$!
@@ -38,7 +39,8 @@ trap 'kill $xpid 2>/dev/null' EXIT
 for _ in $(seq 30); do [ -S /tmp/.X11-unix/X97 ] && break; sleep 1; done
 passed=0; failed=0
 starts=$(sed -n 's/.*Public Sub \(Starting_[A-Za-z_]*\)().*/EditorStart.EditorStartTests.\1/p' ../EditorStartTests.vb)
-for part in Launcher Gsm Modbus Instrument Communicator Boot Editor Configurator $starts; do
+closes=$(sed -n 's/.*Public Sub \(Closing_[A-Za-z_]*\)().*/Closing.ClosingTests.\1/p' ../ClosingTests.vb)
+for part in Launcher Gsm Modbus Instrument Communicator Boot Editor Configurator $starts $closes; do
   log=$(mktemp)  # kept as tests/bin/PART.log, stack traces included
   filter="-namespace Tests.$part"; case $part in *.*) filter="-method Tests.$part";; esac
   for try in 1 2; do  # a runner that could not reach the X server runs once more
@@ -50,12 +52,17 @@ for part in Launcher Gsm Modbus Instrument Communicator Boot Editor Configurator
       kill -0 $tpid 2>/dev/null || break
       sleep 1
     done
-    sleep 1; { pkill -9 -P $tpid; kill -9 $tpid; wait $tpid; } 2>/dev/null || true
+    sleep 1; { pkill -9 -P $tpid; kill -9 $tpid; } 2>/dev/null || true
+    rc=0; wait $tpid 2>/dev/null || rc=$?
+    pkill -9 -f 'socat pty,raw,echo=0,link=/dev/ttyUSB1' || true  # left by a process that ended itself
     grep -q 'Could not open display' "$log" || break
   done
   grep -v '^ *at \|^\s*$\|GLib\|X locale\|^===\|xUnit.net Console' "$log"
-  line=$(grep -o 'Total: [0-9]*, Errors: [0-9]*, Failed: [0-9]*' "$log" | tail -1)
+  line=$(grep -o 'Total: [0-9]*, Errors: [0-9]*, Failed: [0-9]*' "$log" | tail -1 || true)
   mv -f "$log" "$part.log"
+  if [ -z "$line" ] && [ $rc -eq 0 ] && grep -q '^Closing while polling.$' "$part.log"; then
+    echo "  $part: the program ended the process"; passed=$((passed + 1)); continue
+  fi
   if [ -z "$line" ]; then echo "  $part: the runner gave no summary"; failed=$((failed + 1)); continue; fi
   set -- $(echo "$line" | tr -dc '0-9 ')
   echo "  $part: $line"
