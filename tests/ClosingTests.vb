@@ -12,13 +12,8 @@ Public Class ClosingTests
     Public Sub Closing_the_Communicator_while_it_polls_ends_the_program()
         Dim S As New Communicator.CommunicatorSession
         Const Main = Communicator.CommunicatorSession.Main, Soglie = Communicator.CommunicatorSession.Soglie
-        S.Ui.Click(Main, "Button_Open_Directory")
-        Assert.True(ToolDomain.Until(Function() S.Ui.Read(Main, "Button_Open_Directory.Text") = "OK"))
-        S.Ui.SelectFolder(Main, "FolderDlg", IO.Path.Combine(IO.Path.GetDirectoryName(GetType(ClosingTests).Assembly.Location), "MDBConfig_Resources", "_SET_BY11250_01_01_01"))
-        S.Ui.Mouse(Main, "Button_Open_Directory")
-        Assert.True(ToolDomain.Until(Function() S.Ui.IsOpen(Soglie)))
-        S.Ui.Pick(Soglie, "Combo_SelCOM", S.Line.Link)
-        S.Ui.Mouse(Soglie, "GO_STOP")
+        S.OpenTables()
+        S.Go(Soglie)
         Assert.True(ToolDomain.Until(Function() S.Ui.Cell(Soglie, "DGrid_Registers", "Register_ReadVal", 0) = "2000"))
         S.Ui.Mouse(Main, "PictureBox_Close")
         Assert.True(ToolDomain.Until(AddressOf S.Tool.Ended, 20), "the program goes on")
@@ -27,9 +22,7 @@ Public Class ClosingTests
     <Fact>
     Public Sub Closing_the_Instrument_while_it_polls_ends_the_process()
         Dim S As New Instrument.InstrumentSession
-        S.Ui.Pick(Instrument.InstrumentSession.Main, "Combo_SelCOM", S.Line.Link)
-        Assert.True(ToolDomain.Until(Function() S.Ui.Read(Instrument.InstrumentSession.Main, "Combo_SelCOM.Text") = S.Line.Link))
-        S.Ui.Mouse(Instrument.InstrumentSession.Main, "GO_STOP")
+        S.Go()
         Assert.True(ToolDomain.Until(Function() S.Ui.Read(Instrument.InstrumentSession.Panel, "LB_SERIAL_NUMBER.Text") <> ""))
         ' The program's End ends this process: test.sh counts that, and only that, as passed.
         Console.WriteLine("Closing while polling.")

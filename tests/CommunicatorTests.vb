@@ -22,7 +22,7 @@ Public Class CommunicatorSession
         Ui.Click(Main, "Button_Open_Directory")
         Assert.True(ToolDomain.Until(Function() Ui.Read(Main, "Button_Open_Directory.Text") = "OK"))
         Ui.SelectFolder(Main, "FolderDlg", IO.Path.Combine(IO.Path.GetDirectoryName(GetType(CommunicatorSession).Assembly.Location), "MDBConfig_Resources", "_SET_BY11250_01_01_01"))
-        Ui.Click(Main, "Button_Open_Directory")
+        Ui.Mouse(Main, "Button_Open_Directory")
         Assert.True(ToolDomain.Until(Function() Ui.IsOpen(Misure) AndAlso Ui.IsOpen(Soglie)))
     End Sub
 

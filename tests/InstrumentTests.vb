@@ -23,7 +23,7 @@ Public Class InstrumentSession
         If Polling() Then Return
         Ui.Pick(Main, "Combo_SelCOM", Line.Link)
         ToolDomain.Until(Function() Ui.Read(Main, "Combo_SelCOM.Text") = Line.Link)
-        Ui.Click(Main, "GO_STOP")
+        Ui.Mouse(Main, "GO_STOP")
         Assert.True(ToolDomain.Until(AddressOf Polling))
     End Sub
 
