@@ -44,7 +44,9 @@ for part in Launcher Gsm Modbus Instrument Communicator Boot Editor Configurator
   log=$(mktemp)  # kept as tests/bin/PART.log, stack traces included
   filter="-namespace Tests.$part"; case $part in *.*) filter="-method Tests.$part";; esac
   for try in 1 2; do  # a runner that could not reach the X server runs once more
-    DISPLAY=:97 MONO_IOMAP=all LD_PRELOAD="$PWD/../../bin/libptyioctl.so" \
+    # A large nursery collects seldom: a file a program leaves open is still open at its next step,
+    # as whenever no collection falls between, rather than closed behind its back by one.
+    DISPLAY=:97 MONO_IOMAP=all MONO_GC_PARAMS=nursery-size=128m LD_PRELOAD="$PWD/../../bin/libptyioctl.so" \
       mono --debug "$runner" Tests.dll -noshadow -appdomains denied $filter >"$log" 2>&1 &
     tpid=$!
     for _ in $(seq 1200); do

@@ -188,6 +188,12 @@ Public Class BootTests
         Dim folder = IO.Path.GetDirectoryName(GetType(BootTests).Assembly.Location)
         Assert.True(IO.File.Exists(IO.Path.Combine(folder, "HEX", "CPU_EXPORT_HEX.hex")))
         Assert.True(IO.File.Exists(IO.Path.Combine(folder, "HEX", "I2CEE_EXPORT_HEX.hex")))
+        ' A second backup at once writes the same exports again and packs them.
+        S.Ui.Post(Main, "TSMI_CPU_Backup_Click", "TSMI_CPU_Backup")
+        Assert.Equal("Do you want to repeat the backup operation ?", S.Answer(0))
+        Assert.True(ToolDomain.Until(Function() S.Ui.IsOpen("DialogForm"), 60), S.Status())
+        S.Ui.Click(Main, "SaveFileDialog1.openSaveButton")
+        Assert.Equal("Backup succesfully finished.", S.Until("Backup succesfully finished.", "Backup aborted."))
     End Sub
 
     <Fact>

@@ -97,6 +97,8 @@ Public Class EditorTests
         Assert.Equal("Parametri", Ui.Read(Main, "TabControl_Valori.SelectedTab.Text"))
         Ui.Mouse(Main, Tabs & "1", Tabs & "0")
         Assert.True(ToolDomain.Until(Function() Ui.Read(Main, Tabs & "0.Text") = "Parametri"))
+        ' Dragged either way, the dragged tab's page is the one shown.
+        Assert.Equal({"Parametri", "True", "False"}, {Ui.Read(Main, "TabControl_Valori.SelectedTab.Text"), Ui.Read(Main, "DGV_Parametri.Visible"), Ui.Read(Main, "DGV_Risorse.Visible")})
     End Sub
 
     <Fact>

@@ -469,12 +469,14 @@ Module FunzioniXML
         ' XML-special characters when it is saved.
         FileDaLeggere = My.Computer.FileSystem.OpenTextFileReader(NomeFileHEX_CPU_Completo)
         DataString = FileDaLeggere.ReadToEnd
+        FileDaLeggere.Close()
         XML_AggiungiElemento(XmlFileDoc, "HEXFILES", "CPUHEX", _
                              DataString)
         ' The I2C EEPROM hex file is optional: an empty name leaves I2CHEX out of the package.
         If NomeFileHEX_I2CEE_Completo <> "" Then
             FileDaLeggere = My.Computer.FileSystem.OpenTextFileReader(NomeFileHEX_I2CEE_Completo)
             DataString = FileDaLeggere.ReadToEnd
+            FileDaLeggere.Close()
             XML_AggiungiElemento(XmlFileDoc, "HEXFILES", "I2CHEX", _
                                              DataString)
         End If

@@ -50,6 +50,9 @@ Public Class TabControlDnD
                     ' For a target to the left, removing the source leaves the target's index
                     ' unchanged, so inserting there puts the source before it.
                     TabPages.Insert(TabPages.IndexOf(tbp), _SourceTabPage)
+                    ' Windows moves the selection along with the shown page when a page goes in before it;
+                    ' Mono keeps the index, which then no longer names the page shown.
+                    If Type.GetType("Mono.Runtime") IsNot Nothing Then SelectedIndex += 1
                     SelectedTab = _SourceTabPage
                 ElseIf TabPages.IndexOf(tbp) > TabPages.IndexOf(_SourceTabPage) Then
                     TabPages.Remove(_SourceTabPage)
