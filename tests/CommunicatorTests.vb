@@ -81,8 +81,12 @@ Public Class CommunicatorTests
         Assert.True(ToolDomain.Until(Function() S.Ui.Cell(Soglie, "DGrid_Registers", "Register_ProgVal", 0) = "2500"))
         Assert.True(S.Ui.Type(Soglie, "DGrid_Registers", "Register_ProgVal", 6, "0.9.50"))
         Assert.True(ToolDomain.Until(Function() S.Ui.Cell(Soglie, "DGrid_Registers", "Register_ProgVal", 6) = "0.950"))
-        S.Ui.Click(Soglie, "Button_Write")
+        ' The strip is narrower than its buttons: WRITE sits in its overflow drop-down, which closes once clicked.
+        Assert.Equal("True", S.Ui.Read(Soglie, "Button_Write.IsOnOverflow"))
+        S.Ui.Mouse(Soglie, "BarraComandi.OverflowButton")
+        S.Ui.Mouse(Soglie, "Button_Write")
         Assert.True(ToolDomain.Until(Function() S.Slave.Registers(261) = 2500 AndAlso S.Slave.Registers(269) = 950))
+        Assert.True(ToolDomain.Until(Function() S.Ui.Read(Soglie, "BarraComandi.OverflowButton.DropDown.Visible") = "False"))
         Assert.True(ToolDomain.Until(Function() Read(Soglie, 0) = "2500"))
         S.Slave.Registers(261) = 2000
         S.Slave.Registers(269) = 900

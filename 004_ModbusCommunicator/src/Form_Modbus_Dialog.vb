@@ -832,6 +832,9 @@ Partial Public Class Form_Modbus_Dialog
     End Sub
 
     Private Sub Button_Write_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button_Write.Click
+        ' Mono closes the drop-down a clicked item sits in only if the item is still enabled after
+        ' its click; Windows closes it either way.
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then BarraComandi.OverflowButton.HideDropDown()
         ' Stays disabled until SetupValoriGrigliaWrite enables it again, so a second write cannot
         ' be requested while one is pending.
         Button_Write.Enabled = False
