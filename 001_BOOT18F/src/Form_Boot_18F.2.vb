@@ -310,6 +310,9 @@ Partial Public Class Form_Boot_18F
                         Call Connetti_Disconnetti_Device()
                     End If
                 End If
+            Else
+                File_PictureBox.Image = My.Resources.document_plain
+                TSB_Open.Enabled = True
             End If
         Else
             ' On cancel, the plain icon and the Open button are put back.
