@@ -275,6 +275,7 @@ VaiAllaFine:
         TSB_VerifyAll.Enabled = True
         TSMI_CPU_VerifyAll.Enabled = True
         TSB_Go.Enabled = True                     'TSB_Go Riabilitato
+        TSB_Backup.Enabled = True
         TSB_Connect.Enabled = True
         LB_DeviceStatus.Text = "Update succesfully finished."
         TimerPrincipale.Start()
