@@ -3,6 +3,8 @@ Partial Public Class Form_Boot_18F
 
     Private Sub Connetti_Disconnetti_Device()
 
+        Dim InChiusura As Boolean = False
+
         Try
 
             Device_CPU_Picture.Visible = True
@@ -94,9 +96,17 @@ Partial Public Class Form_Boot_18F
 
                                     If Connetti_Device() > 0 Then
                                         TimerPrincipale.Start()
+                                    Else
+                                        F_Richiesta_Connessione = False
+                                        Connetti_Disconnetti_Device()
+                                        Exit Sub
                                     End If
 
-                                    Load_DevData()
+                                    If Load_DevData() < 0 Then
+                                        F_Richiesta_Connessione = False
+                                        Connetti_Disconnetti_Device()
+                                        Exit Sub
+                                    End If
 
                                 End If
 
@@ -138,6 +148,7 @@ Partial Public Class Form_Boot_18F
 
             Else
                 'chiudo la porta
+                InChiusura = True
                 TimerPrincipale.Stop()
 
                 TSB_Open.Enabled = True
@@ -210,10 +221,13 @@ Partial Public Class Form_Boot_18F
             End If
 
         Catch ex As Exception
-            ' Any error shows its message and forces the disconnect path through a recursive call.
+            ' Any error shows its message; an error outside the disconnect path forces that path
+            ' through a recursive call.
             MsgBox(ex.Message)
-            F_Richiesta_Connessione = False
-            Connetti_Disconnetti_Device()
+            If InChiusura = False Then
+                F_Richiesta_Connessione = False
+                Connetti_Disconnetti_Device()
+            End If
         End Try
 
     End Sub
@@ -370,9 +384,9 @@ Partial Public Class Form_Boot_18F
             Device_CPU_Picture.Width = File_PictureBox.Width
             Device_CPU_Picture.Top = File_PictureBox.Top
             If ToolStripDevice.Visible = True Then
-                Device_CPU_Picture.Left = CInt((SplitContainer1.Panel2.ClientSize.Width - 64) / 2 - Device_ADD_Picture.Width / 2)
+                Device_CPU_Picture.Left = CInt((SplitContainer1.Panel2.ClientSize.Width - 64) / 2 - Device_CPU_Picture.Width / 2)
             Else
-                Device_CPU_Picture.Left = CInt(SplitContainer1.Panel2.ClientSize.Width / 2 - Device_ADD_Picture.Width / 2)
+                Device_CPU_Picture.Left = CInt(SplitContainer1.Panel2.ClientSize.Width / 2 - Device_CPU_Picture.Width / 2)
             End If
         End If
     End Sub
