@@ -62,7 +62,7 @@ Module Funzioni_Grafiche
                 Colore = Immagine.GetPixel(x, y)
                 Alpha = Colore.A
 
-                If (Alpha > 0) Or ((Rosso + Verde + Blu) > 0) Then
+                If (Alpha > 0) Or ((CInt(Colore.R) + CInt(Colore.G) + CInt(Colore.B)) > 0) Then
                     Rosso = CInt(Colore.R * Level)
                     ' Only the upper bound is clipped, because Color.FromArgb rejects channel
                     ' values above 255.
