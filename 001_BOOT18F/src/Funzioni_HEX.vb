@@ -26,61 +26,64 @@ Module Funzioni_HEX
 
         'Apertura del canale di input
         Dim FileHEX As System.IO.StreamReader = My.Computer.FileSystem.OpenTextFileReader(Percorso & "\" & NomeFileHEX)
+        Try
 
-        While Not FileHEX.EndOfStream
+            While Not FileHEX.EndOfStream
 
-            DataString = FileHEX.ReadLine()
+                DataString = FileHEX.ReadLine()
 
-            If Mid(DataString, 1, 1) = ":" Then
+                If Mid(DataString, 1, 1) = ":" Then
 
-                Dim DataSegmentCount As Byte = CByte(CUInt("&H" & Mid(DataString, 2, 2)))           'Inizio linea HEX
-                ' The leading 1 keeps the text five digits long, and the mask strips it again,
-                ' e.g. "&H1F000" gives F000.
-                HiAddress16 = Val("&H1" & Mid(DataString, 4, 4)) And &HFFFF
-                NewLine_Rec_Type = CUInt("&H" & Mid(DataString, 8, 2))
-                Dim DataSegment As String = Mid(DataString, 10, DataSegmentCount * 2)
+                    Dim DataSegmentCount As Byte = CByte(CUInt("&H" & Mid(DataString, 2, 2)))           'Inizio linea HEX
+                    ' The leading 1 keeps the text five digits long, and the mask strips it again,
+                    ' e.g. "&H1F000" gives F000.
+                    HiAddress16 = Val("&H1" & Mid(DataString, 4, 4)) And &HFFFF
+                    NewLine_Rec_Type = CUInt("&H" & Mid(DataString, 8, 2))
+                    Dim DataSegment As String = Mid(DataString, 10, DataSegmentCount * 2)
 
-                ReDim tmp_Vector(DataSegmentCount - 1)
+                    ReDim tmp_Vector(DataSegmentCount - 1)
 
-                Select Case NewLine_Rec_Type
+                    Select Case NewLine_Rec_Type
 
-                    Case 0
+                        Case 0
 
-                        For i = 0 To DataSegmentCount - 1 Step 1
-                            ' The full address is the upper 16 bits from the last type 4 record
-                            ' times 65536, plus the record offset and the byte index. For example,
-                            ' upper 0030 with offset 0010 and i=2 gives 300012.
-                            Pointer = CUInt((Extended_Segment_Addrss * 65536) + HiAddress16 + i)
-                            FindAddr = Dec2Hex(Pointer, 6)
-                            FileMemory(Address).IndirizzoHEX = FindAddr
-                            FindAddr = Dec2Hex(CUInt("&H" & Mid(DataSegment, (i * 2) + 1, 2)), 2)
-                            FileMemory(Address).DatoHEX = FindAddr
-                            Address += 1
-                        Next i
+                            For i = 0 To DataSegmentCount - 1 Step 1
+                                ' The full address is the upper 16 bits from the last type 4 record
+                                ' times 65536, plus the record offset and the byte index. For example,
+                                ' upper 0030 with offset 0010 and i=2 gives 300012.
+                                Pointer = CUInt((Extended_Segment_Addrss * 65536) + HiAddress16 + i)
+                                FindAddr = Dec2Hex(Pointer, 6)
+                                FileMemory(Address).IndirizzoHEX = FindAddr
+                                FindAddr = Dec2Hex(CUInt("&H" & Mid(DataSegment, (i * 2) + 1, 2)), 2)
+                                FileMemory(Address).DatoHEX = FindAddr
+                                Address += 1
+                            Next i
 
-                    Case 1
-                        ' Type 1 is the end-of-file record. Anything after it is ignored.
-                        Exit While
+                        Case 1
+                            ' Type 1 is the end-of-file record. Anything after it is ignored.
+                            Exit While
 
-                    Case 4
-                        Extended_Segment_Addrss = Val("&H1" & Mid(DataString, 10, 4)) And &HFFFF
+                        Case 4
+                            Extended_Segment_Addrss = Val("&H1" & Mid(DataString, 10, 4)) And &HFFFF
 
-                End Select
+                    End Select
 
-                ' Checked after every record, so a flag is set once a type 4 record selects 20xxxx
-                ' or F0xxxx. Flags are never cleared here.
-                Select Case Extended_Segment_Addrss
-                    Case 32
-                        F_Presenza_UserMemory = True
-                    Case 240
-                        F_Presenza_DataMemory = True
-                End Select
+                    ' Checked after every record, so a flag is set once a type 4 record selects 20xxxx
+                    ' or F0xxxx. Flags are never cleared here.
+                    Select Case Extended_Segment_Addrss
+                        Case 32
+                            F_Presenza_UserMemory = True
+                        Case 240
+                            F_Presenza_DataMemory = True
+                    End Select
 
 
-            End If
+                End If
 
-        End While
-        FileHEX.Close()
+            End While
+        Finally
+            FileHEX.Close()
+        End Try
 
         RetValue = 1
         Return RetValue
@@ -300,15 +303,20 @@ Module Funzioni_HEX
                 Select Case NewLine_Char
                     Case 58 'carattere ":"
 
-                        NewLine_Rec_Type = CShort(CUInt("&H" & Mid(DataString, 8, 2)))        'Prelevo il tipo di linea (DataLine, FineInfile, ecc..)
-                        NewLine_Data_Count = CShort(CUInt("&H" & Mid(DataString, 2, 2)))      'Prelevo il numero di bytes nella linea
-                        NewLine_Adress = Val("&H1" & Mid(DataString, 4, 4)) And &HFFFF
-                        Checksum = 0
-                        ' Count, two address bytes, type, data and checksum are summed. A valid
-                        ' line totals 0 modulo 256, e.g. ":00000001FF" gives 01+FF = 100.
-                        For i = 0 To (NewLine_Data_Count + 4)
-                            Checksum += CUInt("&H" & Mid(DataString, (2 * i) + 2, CInt(2)))
-                        Next i
+                        Try
+                            NewLine_Rec_Type = CShort(CUInt("&H" & Mid(DataString, 8, 2)))        'Prelevo il tipo di linea (DataLine, FineInfile, ecc..)
+                            NewLine_Data_Count = CShort(CUInt("&H" & Mid(DataString, 2, 2)))      'Prelevo il numero di bytes nella linea
+                            NewLine_Adress = Val("&H1" & Mid(DataString, 4, 4)) And &HFFFF
+                            Checksum = 0
+                            ' Count, two address bytes, type, data and checksum are summed. A valid
+                            ' line totals 0 modulo 256, e.g. ":00000001FF" gives 01+FF = 100.
+                            For i = 0 To (NewLine_Data_Count + 4)
+                                Checksum += CUInt("&H" & Mid(DataString, (2 * i) + 2, CInt(2)))
+                            Next i
+                        Catch ex As Exception
+                            RetVal = -2
+                            GoTo Chiusura
+                        End Try
 
                         If (Checksum And 255) <> 0 Then
                             RetVal = -3
@@ -354,7 +362,7 @@ Chiusura:
         Vint = CLng(MyInteger)
         HexStr = Hex(Vint)
         If (Len(HexStr) > Width) Then
-            Return (Mid(HexStr, (Len(HexStr) - Width), Width))
+            Return (Mid(HexStr, (Len(HexStr) - Width + 1), Width))
         Else
             ' Left-pads with zeros to MyWidth, e.g. Dec2Hex(10, 4) gives "000A".
             Do While (Not (Len(HexStr) = Width))
