@@ -54,23 +54,32 @@ Public Class Dialog_SetInput
         End If
     End Sub
 
+    Private Function FindParIndex(ByVal Pointer As Object) As Integer
+        For iPar As Integer = 0 To Application_Parameters.Count - 1
+            If CInt(Application_Parameters(iPar).IDNum) = CInt(Pointer) Then
+                Return iPar
+            End If
+        Next
+        Return -1
+    End Function
+
     Private Sub SetControls()
-        ' NumDigitalInput counts from 1, hence the -1. Here the pointer is used directly as an
-        ' index into Application_Parameters.
+        ' NumDigitalInput counts from 1, hence the -1. Here the pointer is matched against IDNum
+        ' to find the index into Application_Parameters.
         If Application_DigitalInputFunctions(NumDigitalInput - 1).DelayOff_Pointer IsNot Nothing Then
-            IndexParDelayOff = CInt(Application_DigitalInputFunctions(NumDigitalInput - 1).DelayOff_Pointer)
+            IndexParDelayOff = FindParIndex(Application_DigitalInputFunctions(NumDigitalInput - 1).DelayOff_Pointer)
             TB_DelayOff_Input.Enabled = True
             TB_DelayOff_Input.Text = Application_Parameters(IndexParDelayOff).CurVal
         End If
 
         If Application_DigitalInputFunctions(NumDigitalInput - 1).DelayOn_Pointer IsNot Nothing Then
-            IndexParDelayON = CInt(Application_DigitalInputFunctions(NumDigitalInput - 1).DelayOn_Pointer)
+            IndexParDelayON = FindParIndex(Application_DigitalInputFunctions(NumDigitalInput - 1).DelayOn_Pointer)
             TB_DelayOn_Input.Enabled = True
             TB_DelayOn_Input.Text = Application_Parameters(IndexParDelayON).CurVal
         End If
 
         If Application_DigitalInputFunctions(NumDigitalInput - 1).Config_Pointer IsNot Nothing Then
-            IndexParConfig = CInt(Application_DigitalInputFunctions(NumDigitalInput - 1).Config_Pointer)
+            IndexParConfig = FindParIndex(Application_DigitalInputFunctions(NumDigitalInput - 1).Config_Pointer)
             Dim ValConfig As String = Application_Parameters(IndexParConfig).CurVal
             For Each ctrl As Windows.Forms.Control In Panel1.Controls
                 If TypeOf ctrl Is CheckBox Then
