@@ -397,6 +397,9 @@ Public Class Dialog_SetOutput
                             ' Cells and column styles from the previous state are removed first.
                             ' The column count changes between 1, 3 and 5, and leftover cells or
                             ' styles would shift the new layout.
+                            Do While currentTable.Controls.Count > 0
+                                currentTable.Controls.Item(0).Dispose()
+                            Loop
                             currentTable.Controls.Clear()
                             currentTable.ColumnStyles.Clear()
                             currentTable.Margin = New System.Windows.Forms.Padding(0)
