@@ -339,6 +339,13 @@ Public Class Dialog_SetSMS
             Stringa &= " "
         End While
 
+        ' A message longer than the area would run into the next area or lose its tail, so it is
+        ' refused.
+        If Len(Stringa) > LunAreaFlashSMS Then
+            MsgBox("ATTENZIONE: Il messaggio supera la lunghezza dell'area di memoria. Impossibile salvare.", MsgBoxStyle.Critical)
+            Exit Function
+        End If
+
         ' With any other Mode the function returns False and the dialog stays open.
         If Mode = "edit" Then
 
@@ -359,8 +366,6 @@ Public Class Dialog_SetSMS
             'Se stiamo scrivendo il messaggio SMS
             StringaHex = ""
 
-            ' Exactly LunAreaFlashSMS characters are sent, so any character beyond the area is
-            ' dropped.
             For i = 1 To LunAreaFlashSMS
 
                 StringaMes = CStr(Asc(Mid(Stringa, i, 1)))
@@ -452,7 +457,7 @@ Public Class Dialog_SetSMS
         ' the caret at 7.
         RichTextBox_SMS.SelectionStart = CurCursorPos + Len(ToInsert)
         Label_PosCursore.Text = CStr(RichTextBox_SMS.SelectionStart)
-        Call ColoraTesto(RichTextBox_SMS, ToInsert, "?", "#", "KK", "*", "/", Color.Red)
+        Call ColoraTesto(RichTextBox_SMS, POD, "?", "#", "KK", "*", "/", Color.Red)
         RichTextBox_SMS.Focus()
         RichTextBox_SMS.ScrollToCaret()
     End Sub
