@@ -262,7 +262,7 @@ Module Funzioni_Device
                         HighRange = Dec2Hex(Indirizzo, 6)
                         Exit Function
                     End If
-                    Indirizzo -= 1
+                    If Counter1 > 0 Then Indirizzo -= 1
                 Next
 
             End If
@@ -763,28 +763,27 @@ Module Funzioni_Device
                                 Case 0, 1
                                     XVal32C = (ArrayHex * 65536) + XVal32
 
-                                    ' Each area's start address is the first byte stored, not the
-                                    ' lowest one. Rendering starts there, so records must arrive
-                                    ' in ascending address order within each area.
-                                    If ControlMemCounter_PM = 0 Then X_ProgramAddr = XVal32C
+                                    ' Each area starts at the lowest byte stored in it, whatever
+                                    ' the order of its records.
+                                    If ControlMemCounter_PM = 0 Or XVal32C < X_ProgramAddr Then X_ProgramAddr = XVal32C
                                     PMBytesBuffer(XVal32C) = Mid(ASHEXHX32, Y * 2 + 1, 2)
                                     If MaxAddr_PM < XVal32C Then MaxAddr_PM = XVal32C
                                     ControlMemCounter_PM += 1
 
                                 Case 32 'UM
-                                    If ControlMemCounter_UM = 0 Then X_UserAddr = XVal32
+                                    If ControlMemCounter_UM = 0 Or XVal32 < X_UserAddr Then X_UserAddr = XVal32
                                     UMBytesBuffer(XVal32) = Mid(ASHEXHX32, Y * 2 + 1, 2)
                                     If MaxAddr_UM < XVal32 Then MaxAddr_UM = XVal32
                                     ControlMemCounter_UM += 1
 
                                 Case 48             'CFG
-                                    If ControlMemCounter_CF = 0 Then X_CpuFuses = XVal32
+                                    If ControlMemCounter_CF = 0 Or XVal32 < X_CpuFuses Then X_CpuFuses = XVal32
                                     CFBytesBuffer(XVal32) = Mid(ASHEXHX32, Y * 2 + 1, 2)
                                     If MaxAddr_CF < XVal32 Then MaxAddr_CF = XVal32
                                     ControlMemCounter_CF += 1
 
                                 Case 240            'DM
-                                    If ControlMemCounter_DM = 0 Then X_DataAddr = XVal32
+                                    If ControlMemCounter_DM = 0 Or XVal32 < X_DataAddr Then X_DataAddr = XVal32
                                     DMBytesBuffer(XVal32) = Mid(ASHEXHX32, Y * 2 + 1, 2)
                                     If MaxAddr_DM < XVal32 Then MaxAddr_DM = XVal32
                                     ControlMemCounter_DM += 1
@@ -1350,7 +1349,7 @@ INHX32_Failure:
 
             If Not Signed Then
 
-                If MyNegativo = "-" Then
+                If MyNegativo = "-" And Not MyInteger = 0 Then
                     ' Unsigned negatives wrap over NumBytes bytes: "-.1" with NumBytes 1 gives
                     ' 255.
                     MyInteger = CInt(InputString) + 256 ^ NumBytes
