@@ -100,7 +100,9 @@ Public Class GTabControl
         Dim altmax As Integer = 0
         Dim misure As SizeF 'largheza e altezza dell'etichetta
         For Each tabs As TabPage In TabPages
-            misure = tabs.CreateGraphics.MeasureString(tabs.Text, Font)
+            Using grx As Graphics = tabs.CreateGraphics
+                misure = grx.MeasureString(tabs.Text, Font)
+            End Using
             If largmax < misure.Width Then largmax = misure.Width
             If altmax < misure.Height Then altmax = misure.Height
         Next
@@ -140,6 +142,11 @@ Public Class GTabControl
             End If
         Catch ex As Exception
 
+        Finally
+            TestoTitoloOn.Dispose()
+            TestoTitoloOff.Dispose()
+            SfondoTitoloOn.Dispose()
+            SfondoTitoloOff.Dispose()
         End Try
     End Sub
 
@@ -175,6 +182,7 @@ Public Class GTabControl
             End Using
 
             sfondo = Brushes.LightGray
+            pennacroce.Dispose()
             pennacroce = New Pen(Color.DimGray, 2F)
 
             Using grx As Graphics = Graphics.FromImage(m_bmpfocusoff) 'FONDO
@@ -185,6 +193,7 @@ Public Class GTabControl
             End Using
 
             sfondo = Brushes.Red
+            pennacroce.Dispose()
             pennacroce = New Pen(Color.White, 2F)
 
             Using grx As Graphics = Graphics.FromImage(m_bmpmover) 'FONDO
@@ -193,6 +202,8 @@ Public Class GTabControl
                 grx.DrawLine(pennacroce, ptcroce1, ptcroce3) 'CROCE X MOUSE OVER
                 grx.DrawLine(pennacroce, ptcroce2, ptcroce4) 'CROCE X MOUSE OVER
             End Using
+            pennacroce.Dispose()
+            penna.Dispose()
         End If
     End Sub
 
@@ -213,6 +224,7 @@ Public Class GTabControl
             ' The removed title may have been the widest, so header size is recomputed.
             RidimensionaTitoli()
         End If
+        MyBase.OnMouseClick(e)
     End Sub
     Protected Overrides Sub OnMouseMove(ByVal e As MouseEventArgs) 'Gestione dinamica immagine DnD e X chiusura
         Try
@@ -231,6 +243,7 @@ Public Class GTabControl
                 End If
                 MyBase.OnMouseMove(e) ' NOTA BENE: ' questo imprescendibile !!
             Else
+                MyBase.OnMouseMove(e)
                 Me.Cursor = Cursors.Default 'Impostiamo il cursore al default
                 Dim rct As Rectangle = Me.GetTabRect(Me.SelectedIndex) 'Rettangolo della tabpage corrente
                 Dim rctBtn As New Rectangle(New Point(rct.X + rct.Width - m_coordbmp.X, m_coordbmp.Y), New Size(m_bmpw, m_bmph))
@@ -239,8 +252,13 @@ Public Class GTabControl
                     If rctBtn.Contains(e.Location) Then
                         ' Paints straight onto the control outside the paint cycle. The next
                         ' repaint redraws the header through Ridisegna.
-                        Me.CreateGraphics.DrawImage(m_bmpmover, New Point(rct.X + rct.Width - m_coordbmp.X, m_coordbmp.Y))
-                    Else : Me.CreateGraphics.DrawImage(m_bmpfocuson, New Point(rct.X + rct.Width - m_coordbmp.X, m_coordbmp.Y))
+                        Using grx As Graphics = Me.CreateGraphics
+                            grx.DrawImage(m_bmpmover, New Point(rct.X + rct.Width - m_coordbmp.X, m_coordbmp.Y))
+                        End Using
+                    Else
+                        Using grx As Graphics = Me.CreateGraphics
+                            grx.DrawImage(m_bmpfocuson, New Point(rct.X + rct.Width - m_coordbmp.X, m_coordbmp.Y))
+                        End Using
                     End If
                 End If
             End If
