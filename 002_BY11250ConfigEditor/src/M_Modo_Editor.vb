@@ -61,10 +61,10 @@ Module M_Modo_Editor
         Dim ReturnValue As System.Array = Nothing   'Ritorno Funzione
         Dim ObjectArray() As Byte                   'Ritorno Funzione
         Dim PtrByte As Integer                      'Puntatore Locale
-        Dim RealValue As Integer                    'Valore Decimale della stringa
+        Dim RealValue As Long                       'Valore Decimale della stringa
         Dim SignedBit As String                     'Bit di segno della stringa
 
-        ' Only the first character sets the sign. The whole string must convert to Integer or the
+        ' Only the first character sets the sign. The whole string must convert to Long or the
         ' next line throws.
         SignedBit = Mid(SignedValue, 1, 1)    'Prendo la parte di segno
         RealValue = SignedValue             'Prendo il valore della stringa
@@ -73,7 +73,7 @@ Module M_Modo_Editor
             RealValue = RealValue + (256 ^ BytesLenght) 'Levo 256 elevato alla lunghezza in byte della stringa
         End If
         ' A value that does not fit in BytesLenght bytes returns Nothing.
-        If RealValue < (256 ^ BytesLenght) Then     'Il valore deve essere minore di 256 elevato alla lunghezza in byte della stringa
+        If RealValue >= 0 And RealValue < (256 ^ BytesLenght) Then     'Il valore deve essere minore di 256 elevato alla lunghezza in byte della stringa
             ReDim ObjectArray(BytesLenght - 1)      'Ridimensiono l'array in lunghezza per la stringa
             ' Most significant byte goes first: 300 in 2 bytes gives 01 2C.
             For PtrByte = BytesLenght - 1 To 0 Step -1  'Ripeto il tutto per la lunghezza del valore in byte a partire dall'ultimo in avanti
