@@ -25,15 +25,16 @@ Partial Public Class MemoryControl_Form
     ''' confirmation.
     ''' </summary>
     Private Sub Button_CLOCK_Now_Click(sender As Object, e As EventArgs) Handles Button_CLOCK_Now.Click
-        NumericUpDown_CLOCK_Year.Value = Date.Today.Year
-        NumericUpDown_CLOCK_Month.Value = Date.Today.Month
-        NumericUpDown_CLOCK_Day.Value = Date.Today.Day
+        Dim Adesso As Date = Date.Now
+        NumericUpDown_CLOCK_Year.Value = Adesso.Year
+        NumericUpDown_CLOCK_Month.Value = Adesso.Month
+        NumericUpDown_CLOCK_Day.Value = Adesso.Day
         ' DayOfWeek counts Sunday as 0 through Saturday as 6. Setting a NumericUpDown Value
         ' outside Minimum..Maximum throws, so this control's range must accept 0 to 6.
-        NumericUpDown_CLOCK_DayOfWeek.Value = Date.Today.DayOfWeek
-        NumericUpDown_CLOCK_Hour.Value = Date.Now.Hour
-        NumericUpDown_CLOCK_Minute.Value = Date.Now.Minute
-        NumericUpDown_CLOCK_Second.Value = Date.Now.Second
+        NumericUpDown_CLOCK_DayOfWeek.Value = Adesso.DayOfWeek
+        NumericUpDown_CLOCK_Hour.Value = Adesso.Hour
+        NumericUpDown_CLOCK_Minute.Value = Adesso.Minute
+        NumericUpDown_CLOCK_Second.Value = Adesso.Second
 
         ' The fields are filled first because Write_Clock reads them back from the controls.
         Write_Clock()
@@ -370,10 +371,12 @@ Partial Public Class MemoryControl_Form
                 BottomRange = ""
                 If TextBox_FLASH_StartAddress.Text <> "" And TextBox_FLASH_EndAddress.Text <> "" Then
 
-                    ' The text is parsed as hex, so "1A0" becomes 416. Input that is not hex makes
-                    ' CUInt throw. Only empty text is checked beforehand.
-                    StartAddress = CUInt("&H" & TextBox_FLASH_StartAddress.Text)
-                    EndAddress = CUInt("&H" & TextBox_FLASH_EndAddress.Text)
+                    ' The text is parsed as hex, so "1A0" becomes 416. Input that is not hex
+                    ' rejects the switch in the same way as a span outside every known region.
+                    If Not UInteger.TryParse(TextBox_FLASH_StartAddress.Text, System.Globalization.NumberStyles.HexNumber, Nothing, StartAddress) OrElse Not UInteger.TryParse(TextBox_FLASH_EndAddress.Text, System.Globalization.NumberStyles.HexNumber, Nothing, EndAddress) Then
+                        sender.checked = False
+                        Exit Sub
+                    End If
 
                     ' The checks run in order and a later match overwrites an earlier one. If the
                     ' span fits more than one region, the CF high bound wins over UM, and UM wins
@@ -417,8 +420,10 @@ Partial Public Class MemoryControl_Form
                 BottomRange = ""
                 If TextBox_EEPROM_StartAddress.Text <> "" And TextBox_EEPROM_EndAddress.Text <> "" Then
 
-                    StartAddress = CUInt("&H" & TextBox_EEPROM_StartAddress.Text)
-                    EndAddress = CUInt("&H" & TextBox_EEPROM_EndAddress.Text)
+                    If Not UInteger.TryParse(TextBox_EEPROM_StartAddress.Text, System.Globalization.NumberStyles.HexNumber, Nothing, StartAddress) OrElse Not UInteger.TryParse(TextBox_EEPROM_EndAddress.Text, System.Globalization.NumberStyles.HexNumber, Nothing, EndAddress) Then
+                        sender.checked = False
+                        Exit Sub
+                    End If
 
                     If StartAddress >= CUInt("&H" & CPU_Spec.DMRangeLow) And EndAddress <= CUInt("&H" & CPU_Spec.DMRangeHigh) Then BottomRange = CPU_Spec.DMRangeHigh
 
@@ -449,8 +454,10 @@ Partial Public Class MemoryControl_Form
                 BottomRange = ""
                 If TextBox_I2CEE_StartAddress.Text <> "" And TextBox_I2CEE_EndAddress.Text <> "" Then
 
-                    StartAddress = CUInt("&H" & TextBox_I2CEE_StartAddress.Text)
-                    EndAddress = CUInt("&H" & TextBox_I2CEE_EndAddress.Text)
+                    If Not UInteger.TryParse(TextBox_I2CEE_StartAddress.Text, System.Globalization.NumberStyles.HexNumber, Nothing, StartAddress) OrElse Not UInteger.TryParse(TextBox_I2CEE_EndAddress.Text, System.Globalization.NumberStyles.HexNumber, Nothing, EndAddress) Then
+                        sender.checked = False
+                        Exit Sub
+                    End If
 
                     If StartAddress >= CUInt("&H" & I2CEEprom_Spec.FullRangeLow) And EndAddress <= CUInt("&H" & I2CEEprom_Spec.FullRangeHigh) Then BottomRange = I2CEEprom_Spec.FullRangeHigh
                 End If
@@ -477,8 +484,10 @@ Partial Public Class MemoryControl_Form
                 BottomRange = ""
                 If TextBox_I2CFRAM_StartAddress.Text <> "" And TextBox_I2CFRAM_EndAddress.Text <> "" Then
 
-                    StartAddress = CUInt("&H" & TextBox_I2CFRAM_StartAddress.Text)
-                    EndAddress = CUInt("&H" & TextBox_I2CFRAM_EndAddress.Text)
+                    If Not UInteger.TryParse(TextBox_I2CFRAM_StartAddress.Text, System.Globalization.NumberStyles.HexNumber, Nothing, StartAddress) OrElse Not UInteger.TryParse(TextBox_I2CFRAM_EndAddress.Text, System.Globalization.NumberStyles.HexNumber, Nothing, EndAddress) Then
+                        sender.checked = False
+                        Exit Sub
+                    End If
                     If StartAddress >= CUInt("&H" & I2CFram_Spec.FullRangeLow) And EndAddress <= CUInt("&H" & I2CFram_Spec.FullRangeHigh) Then BottomRange = I2CFram_Spec.FullRangeHigh
                 End If
                 If BottomRange = "" Then
