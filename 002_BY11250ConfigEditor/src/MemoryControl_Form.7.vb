@@ -303,10 +303,14 @@ Partial Public Class MemoryControl_Form
                 Dim MemBuff_1 As String
                 MemBuff_1 = ""
                 ' Both address boxes must hold valid hexadecimal, because "&H" is prefixed here.
-                ' These conversions sit outside the Try below, so a bad entry raises out of the
-                ' handler before any dialog opens.
-                Lower_Block = CType("&H" & TextBox_FLASH_StartAddress.Text, UInt32)
-                Upper_Block = CType("&H" & TextBox_FLASH_EndAddress.Text, UInt32)
+                ' A bad entry shows a message and ends the handler before any dialog opens.
+                Try
+                    Lower_Block = CType("&H" & TextBox_FLASH_StartAddress.Text, UInt32)
+                    Upper_Block = CType("&H" & TextBox_FLASH_EndAddress.Text, UInt32)
+                Catch ex As Exception
+                    MsgBox(ex.Message)
+                    Exit Sub
+                End Try
                 MemBuff_1 = CPU_Spec.PMRangeHigh ' Ultimo indirizzo di Pagina della memoria (limiti di bit parola per i dati)
                 '# attribuisco il nuovo buffer codificato per 12/14/16 BITS se sono all'interno della problematica
                 DevBuff_FLASH_MemoryInput = AbsoluteMem(DevBuff_FLASH_MemoryInput, TextBox_FLASH_StartAddress.Text, TextBox_FLASH_EndAddress.Text, MemBuff_1)
@@ -385,8 +389,13 @@ Partial Public Class MemoryControl_Form
                 Dim Upper_Block, Lower_Block As UInt32
                 Dim MemBuff_1 As String
                 MemBuff_1 = ""
-                Lower_Block = CType("&H" & TextBox_EEPROM_StartAddress.Text, UInt32)
-                Upper_Block = CType("&H" & TextBox_EEPROM_EndAddress.Text, UInt32)
+                Try
+                    Lower_Block = CType("&H" & TextBox_EEPROM_StartAddress.Text, UInt32)
+                    Upper_Block = CType("&H" & TextBox_EEPROM_EndAddress.Text, UInt32)
+                Catch ex As Exception
+                    MsgBox(ex.Message)
+                    Exit Sub
+                End Try
                 ' The EEPROM remap uses CPU_Spec.DMRangeHigh as the limit passed to AbsoluteMem.
                 MemBuff_1 = CPU_Spec.DMRangeHigh ' Ultimo indirizzo di Pagina della memoria (limiti di bit parola per i dati)
                 '# attribuisco il nuovo buffer codificato per 12/14/16 BITS se sono all'interno della problematica
@@ -458,8 +467,13 @@ Partial Public Class MemoryControl_Form
                 Dim Upper_Block, Lower_Block As UInt32
                 Dim MemBuff_1 As String
                 MemBuff_1 = ""
-                Lower_Block = CType("&H" & TextBox_I2CEE_StartAddress.Text, UInt32)
-                Upper_Block = CType("&H" & TextBox_I2CEE_EndAddress.Text, UInt32)
+                Try
+                    Lower_Block = CType("&H" & TextBox_I2CEE_StartAddress.Text, UInt32)
+                    Upper_Block = CType("&H" & TextBox_I2CEE_EndAddress.Text, UInt32)
+                Catch ex As Exception
+                    MsgBox(ex.Message)
+                    Exit Sub
+                End Try
                 ' The I2C EEPROM remap uses I2CEEprom_Spec.FullRangeHigh as the limit passed to
                 ' AbsoluteMem.
                 MemBuff_1 = I2CEEprom_Spec.FullRangeHigh ' Ultimo indirizzo di Pagina della memoria (limiti di bit parola per i dati)
