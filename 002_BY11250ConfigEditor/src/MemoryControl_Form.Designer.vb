@@ -269,7 +269,7 @@ Partial Class MemoryControl_Form
         Me.TableLayoutPanel_FLASH.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle())
         Me.TableLayoutPanel_FLASH.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
         Me.TableLayoutPanel_FLASH.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 416.0!))
-        Me.TableLayoutPanel_FLASH.Controls.Add(Me.Button_FLASH_EraseWindowIO, 0, 6)
+        Me.TableLayoutPanel_FLASH.Controls.Add(Me.Button_FLASH_EraseWindowIO, 1, 6)
         Me.TableLayoutPanel_FLASH.Controls.Add(Me.RichTextBox_FLASH_InputOutput, 2, 1)
         Me.TableLayoutPanel_FLASH.Controls.Add(Me.ToolStrip_FLASH, 2, 0)
         Me.TableLayoutPanel_FLASH.Controls.Add(Me.Button_FLASH_FromInput, 1, 4)
