@@ -44,7 +44,7 @@ Module List_I2CEEprom
             chk = True
 
         ElseIf UCase(I2CEEpromName) = UCase("24XX256") Then
-            I2CEEprom_Type(counter).Key = "I2CEEName"
+            I2CEEprom_Type(counter).Key = "Name"
             I2CEEprom_Type(counter).Value = "24XX256"
             counter += 1
             I2CEEprom_Type(counter).Key = "PinCount"
