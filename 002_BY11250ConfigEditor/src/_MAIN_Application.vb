@@ -1533,7 +1533,7 @@ Errore_Mappa:
             risposta = CType("", StringBuilder6)
             For indy As Integer = 0 To lista.Count - 1
                 ' Each token is one byte in hex, e.g. "41" gives Chr(65) = "A".
-                risposta &= Chr(CInt("&H" & lista(indy)))
+                If Len(lista(indy)) > 0 Then risposta &= Chr(CInt("&H" & lista(indy)))
             Next
 
             Testo = CStr(risposta)
@@ -1578,9 +1578,8 @@ Errore_Mappa:
                 End If
             End If
 
-            ' CInt limits the result to Int32, so a 4-byte unsigned value above 2147483647 raises
-            ' OverflowException.
-            Parametro.CurVal = CStr(CInt(code)).Trim()                                 'Memorizzo il valore del Parametro
+            ' CLng holds the full range of a 4-byte value, signed or unsigned.
+            Parametro.CurVal = CStr(CLng(code)).Trim()                                 'Memorizzo il valore del Parametro
 
             TempPrm = Parametro
 
@@ -1806,7 +1805,7 @@ Errore_Mappa:
                     End If
 
                     'Memorizzo il codice decimale relativo.
-                    Application_Parameters(Parameter_Idx).CurVal = CStr(CInt(cksmCode)).Trim()        'Memorizzo il valore decimale
+                    Application_Parameters(Parameter_Idx).CurVal = CStr(CLng(cksmCode)).Trim()        'Memorizzo il valore decimale
 
                 Next
 
@@ -1818,7 +1817,7 @@ Errore_Mappa:
                     Dim ValParam As Byte() = CType(ReadValParam(Application_Parameters(check_Par)), Byte())   'Legge il valore del parametro
                     ' The checksum parameter must be exactly two bytes; any other length returns
                     ' False.
-                    If ValParam.Length <> 2 Then Exit Function
+                    If ValParam Is Nothing OrElse ValParam.Length <> 2 Then Exit Function
 
                     ' The stored checksum is big-endian: the first byte is high and the second is
                     ' low.
