@@ -749,6 +749,7 @@ Public Class MDI_Form_Terminal
             '
         Catch ex As Exception
             MsgBox(ex.Message)
+            Disponi_Tutto_User()
             F_Richiesta_Connessione = False
             Exit Sub
         End Try
@@ -775,13 +776,13 @@ Public Class MDI_Form_Terminal
                 Dim IndirizzoRegistro As Integer = CInt(TabellaRegistri(I00).Registri(I01).Indirizzo)
                 If Not GruppiRegistri(I00).Nodo_Registro.ContainsKey(IndirizzoRegistro) Then  ' Verifica presenza chiave
                     ' Duplicate addresses in one table are skipped, so the first definition wins.
-                    ' A "BBBB" register counts as address+1 when the span is measured, while its
-                    ' key stays the original address.
+                    ' A "BBBB" register counts as address+1 for the upper end of the span, while
+                    ' its key and the lower end stay the original address.
                     GruppiRegistri(I00).Nodo_Registro.Add(IndirizzoRegistro, NodoTabella)
-                    ' verifica se il registro è a byte che sono due per registro
-                    If TabellaRegistri(I00).Registri(I01).AllineamentoBytes = "BBBB" Then IndirizzoRegistro += 1
                     ' individuazione indirizzo min ram I00
                     If GruppiRegistri(I00).MinAddress >= IndirizzoRegistro Then GruppiRegistri(I00).MinAddress = IndirizzoRegistro
+                    ' verifica se il registro è a byte che sono due per registro
+                    If TabellaRegistri(I00).Registri(I01).AllineamentoBytes = "BBBB" Then IndirizzoRegistro += 1
                     ' individuazione indirizzo max ram I00
                     If GruppiRegistri(I00).MaxAddress <= IndirizzoRegistro Then GruppiRegistri(I00).MaxAddress = IndirizzoRegistro
                 End If
@@ -811,6 +812,7 @@ Public Class MDI_Form_Terminal
             ' connection is refused rather than splitting the read.
             If LenMDBRead > 125 Then
                 MsgBox("Interval reading of registers too large for the node " & GruppiRegistri(I00).Nodo_Registro.GetByIndex(0) & " (must be max 125). Consider splitting registers on multiple tables.", MsgBoxStyle.Exclamation)
+                Disponi_Tutto_User()
                 F_Richiesta_Connessione = False
                 Exit Sub
             End If
