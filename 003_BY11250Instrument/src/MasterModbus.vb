@@ -313,14 +313,14 @@ Public Class MasterModbus
             'Controllo se la matrice è inizializzata
             If _IntMatriceComando Is Nothing Then
                 _IntErrorType = "MDB Command: Undefined Command"
-                Exit Sub
+                GoTo FaseChiusura
             End If
 
             ' Six bytes cover address, function and four bytes of address/quantity. Bytes 1-3 are
             ' read right below, so shorter arrays must be rejected first.
             If _IntMatriceComando.Count < 6 Then
                 _IntErrorType = "MDB Command: Command Lenght Error"
-                Exit Sub
+                GoTo FaseChiusura
             End If
 
             'Controllo se la funzione è una lettura easy per memorizzare il primo registro letto
@@ -360,6 +360,9 @@ Public Class MasterModbus
             'Pulisco il buffer di ingresso 
             DiscardInBuffer()
 
+            'inizializza il flag di messaggio ricevutpo a false
+            F_AvvenutaRX = False
+
             'Invia il comando
             Write(_IntMatriceComando, 0, _IntMatriceComando.Length)
 
@@ -373,9 +376,6 @@ Public Class MasterModbus
             'Definizione Flag errore (timeout)
             _IntErrorFlag = True
             _IntErrorType = "Timeout"
-
-            'inizializza il flag di messaggio ricevutpo a false
-            F_AvvenutaRX = False
 
             ' azzero matrice di ricezione
             'no cambiato per lasciare dopo lo stop il messaggio "grezzo" ricevuto
@@ -442,7 +442,7 @@ Public Class MasterModbus
                     _MatriceRx = _IntMatriceRisposta
 
                     'Se il modo è ASCCII, 
-                    If _ASCIIMode Then
+                    If _IntASCIIMode Then
                         _IntMatriceRisposta = To_MDBRx_ASCII_Bin(_IntMatriceRisposta)
                         ' The decoders signal failure through a non-empty _IntErrorType and a
                         ' Nothing result. They clear _IntErrorType only on success.
@@ -489,6 +489,7 @@ FaseChiusura:
             Else
                 'Error
                 _MatriceRegistri = Nothing
+                _MatriceRisposta = Nothing
                 _ErrorFlag = True
                 _ErrorType = _IntErrorType
                 RaiseEvent MDBError(_ErrorType)
@@ -619,7 +620,7 @@ FaseChiusura:
             Return Risp
         End If
 
-        ReDim Risp(0 To (Inputlength - startposition) / 2 - 1)
+        ReDim Risp(0 To (Inputlength - startposition - 1) \ 2 - 1)
         decodedString = ""
         Mychecksum_string = ""
         mychecksum = 0
