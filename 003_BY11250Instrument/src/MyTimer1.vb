@@ -8,6 +8,8 @@ Public Class MyTimer1
     Private Shared _ElapsedFlag As Boolean = False
     ''' <summary> Timer interval value (milliseconds). </summary>
     Private Shared _IntervalValue As Integer = 50
+    ''' <summary> Time (UTC, so a clock set back an hour does not matter) of the latest restart of this instance. </summary>
+    Private _RunStart As DateTime = DateTime.MinValue
 
     ''' <summary> Standard constructor </summary>
     Public Sub New()
@@ -30,6 +32,8 @@ Public Class MyTimer1
     ''' <remarks></remarks>
     Private Shared Sub OnTimedEvent(ByVal source As Object, ByVal e As ElapsedEventArgs)
 
+        ' Ignore a run that elapsed before the latest restart.
+        If e.SignalTime.ToUniversalTime() < DirectCast(source, MyTimer1)._RunStart Then Return
         ' Stop the timer from running more times.
         source.Stop()
         ' Set a flag to indicate timer has fired
@@ -65,8 +69,8 @@ Public Class MyTimer1
             Return MyTimer1._IntervalValue
         End Get
         Set(ByVal value As Integer)
-            ' Negative values are ignored and the previous value is kept.
-            If value >= 0 Then
+            ' Values below one are ignored and the previous value is kept.
+            If value > 0 Then
                 ' Shared by every instance, and the running timer is not changed. Setting 200
                 ' while a 50 ms run is active still fires at 50 ms. The new value applies only at
                 ' the next restart.
@@ -83,6 +87,7 @@ Public Class MyTimer1
         ' Stopping first makes Start begin a full new interval instead of continuing the old
         ' countdown.
         Me.Stop()                      ' stop timer
+        _RunStart = DateTime.UtcNow
         ' Cleared before Start so the flag only reports this run's expiry.
         MyTimer1._ElapsedFlag = False  ' set flag value to false
         Me.Interval = MyTimer1._IntervalValue ' Set millisecond count.
