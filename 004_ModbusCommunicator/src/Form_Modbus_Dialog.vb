@@ -865,6 +865,9 @@ Partial Public Class Form_Modbus_Dialog
 
             ' Attach an event handler for the
             ' KeyDown, KeyPress and KeyUp events.
+            RemoveHandler MyText.KeyDown, AddressOf TextBox_KeyDown
+            RemoveHandler MyText.KeyPress, AddressOf TextBox_KeyPress
+            RemoveHandler MyText.KeyUp, AddressOf TextBox_KeyUp
             AddHandler MyText.KeyDown, AddressOf TextBox_KeyDown
             AddHandler MyText.KeyPress, AddressOf TextBox_KeyPress
             AddHandler MyText.KeyUp, AddressOf TextBox_KeyUp
@@ -1199,16 +1202,16 @@ Partial Public Class Form_Modbus_Dialog
                     If Not GruppiRegistri(i).Nodo_Registro.ContainsKey(addrh) Then
                         ' mi segno il numero del registro
                         GruppiRegistri(i).Nodo_Registro.Add(addrh, mynode)
-                        ' Allinemento tenuto conto CORRETTO del registro a 32 bit
-                        If TabellaRegistri(Me.Tag).Registri(cc).AllineamentoBytes = "BBBB" Then
-                            ' For a 32-bit register the incremented address is the one the min and
-                            ' max checks see, so the read span reaches its second half-word.
-                            addrh += 1
-                        End If
-
                         ' Cerco l'indirizzo minimo di un gruppo di Nodi
                         If GruppiRegistri(i).MinAddress >= addrh Then
                             GruppiRegistri(i).MinAddress = addrh
+                        End If
+
+                        ' Allinemento tenuto conto CORRETTO del registro a 32 bit
+                        If TabellaRegistri(Me.Tag).Registri(cc).AllineamentoBytes = "BBBB" Then
+                            ' For a 32-bit register the incremented address is the one the max
+                            ' check sees, so the read span reaches its second half-word.
+                            addrh += 1
                         End If
 
                         ' Cerco l'indirizzo massimo di un gruppo di Nodi
@@ -1551,7 +1554,9 @@ Partial Public Class Form_Modbus_Dialog
                                         ' not written unless a later matching row yields a value.
                                         If F_Out_Of_Range Then
                                             DGrid_Registers.Item("Register_ProgVal", RowIndex).Style.BackColor = System.Drawing.Color.LightSalmon
-                                            DGrid_Registers.EditingControl.BackColor = System.Drawing.Color.LightSalmon
+                                            If Not DGrid_Registers.EditingControl Is Nothing Then
+                                                DGrid_Registers.EditingControl.BackColor = System.Drawing.Color.LightSalmon
+                                            End If
                                             MyHalfWordVal = Nothing
                                         End If
                                     End If
@@ -1689,7 +1694,7 @@ Partial Public Class Form_Modbus_Dialog
         '       NumBytes: numero di bytes della rappresentazione del registro. Se la rappresentazione è
         '       unsigned il rappresentabile sarà da zero a (256^NumBytes) -1
         '       Signed = True: Se la variabile è signed allora si consente il segno meno.
-        '       Il valore rappresentabile sarà pertanto tra -(128^NumBytes) e (128^NumBytes) -1
+        '       Il valore rappresentabile sarà pertanto tra -(2^(8*NumBytes-1)) e (2^(8*NumBytes-1)) -1
         'Returns: array integer value in bytes
 
         Dim NPunti As Integer
@@ -1779,8 +1784,8 @@ Partial Public Class Form_Modbus_Dialog
             ' Calcolo dei limiti in base al parametro signed
             If Signed Then
                 ' One signed byte allows -128 to 127.
-                MaxVal = (128 ^ NumBytes) - 1
-                MinVal = -128 ^ NumBytes
+                MaxVal = (2 ^ (8 * NumBytes - 1)) - 1
+                MinVal = -(2 ^ (8 * NumBytes - 1))
             Else
                 ' Unsigned range is 0 to 255 for one byte and 0 to 65535 for two.
                 MaxVal = (256 ^ NumBytes) - 1
@@ -1817,7 +1822,7 @@ Partial Public Class Form_Modbus_Dialog
         Dim MsbString As String
         ' Splits an integer string into BytesLenght bytes, least significant first, using two's
         ' complement for negatives. Returns Nothing when the value does not fit.
-        Dim ValueDec As Integer
+        Dim ValueDec As Long
         Dim MyBytes() As Byte
         Dim i As Integer
 
@@ -1825,7 +1830,7 @@ Partial Public Class Form_Modbus_Dialog
         ' Calcolo del valore binario
 
         MsbString = Mid(SignedValue, 1, 1)
-        ValueDec = CInt(SignedValue)
+        ValueDec = CLng(SignedValue)
         If MsbString = "-" Then
             ' Example: -5 in 2 bytes becomes -5 + 65536 = 65531, split as 0xFB, 0xFF.
             ValueDec = ValueDec + 256 ^ BytesLenght
