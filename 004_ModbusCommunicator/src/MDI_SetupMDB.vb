@@ -406,7 +406,6 @@ Public Class MDI_SetupMDB
                         ' Only commands flagged in WriteRequest are sent, and the flag is cleared
                         ' afterwards, so each requested write goes out once per request.
                         If ChildForm.WriteRequest(Cntr1) = True Then
-                            Exec_Modbus(Comandi(Cntr1))
                             ChildForm.RispostaWrite(Cntr1) = Exec_Modbus(Comandi(Cntr1))
                             ChildForm.WriteRequest(Cntr1) = False
                         End If
@@ -429,11 +428,16 @@ Public Class MDI_SetupMDB
                             ' Reads follow the same rule as writes: send only the flagged entries,
                             ' then clear each flag.
                             If ChildForm.ReadRequest(Cntr1) = True Then
-                                ChildForm.RispostaRead(Cntr1) = Exec_Modbus(Comandi(Cntr1))
+                                Try
+                                    ChildForm.RispostaRead(Cntr1) = Exec_Modbus(Comandi(Cntr1))
+                                Catch ex As Exception
+                                    If Not (ChildForm.IsDisposed) Then MDB_Error(ex.Message)
+                                End Try
                                 ChildForm.ReadRequest(Cntr1) = False
                             End If
                         Next
                     Catch ex As Exception
+                        If Not (ChildForm.IsDisposed) Then MDB_Error(ex.Message)
                     End Try
                 End If
             Else
