@@ -19,6 +19,13 @@ Public Class Dialog_SelPhoneBook
         Me.Close()
     End Sub
 
+    Private Sub Dialog_SelPhoneBook_FormClosing(sender As Object, e As Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+        ' Any close other than OK, including the window close box, undoes the live writes.
+        If Me.DialogResult <> Windows.Forms.DialogResult.OK Then
+            SelectedPhoneBook_Storage = OldSelectedPhoneBook_Storage
+        End If
+    End Sub
+
     Private Sub Dialog_SelPhoneBook_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim cc As Object
 
