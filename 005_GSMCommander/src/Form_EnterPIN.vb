@@ -48,6 +48,7 @@ Public Class Form_EnterPIN
 
         ' Azzeramento variabili delle PIN
         PIN = ""
+        NEWPIN = ""
 
         ' Disabilitazione Bottone OK
         OK.Enabled = False
