@@ -2106,8 +2106,8 @@ Fine:
             ' The LED goes off on the first tick after 20 ms.
             Timer_Timeout_Led_TX.Interval = 20          'acquisisce i 20 millisecondi per mantenere acceso il led (ACCESO IN TX )
             Timer_Timeout_Led_TX.Start()                'accende la spia di trasmissione per 20 millisecondi 
-            _serialPort.Write(Comando & vbNewLine)      'scrive la stringa nella porta seriale
             F_AvvenutaRX = False
+            _serialPort.Write(Comando & vbNewLine)      'scrive la stringa nella porta seriale
 
             'imposta il timer in coda alla ricezione per attendere l'eventuale sopraggiungere del primo carattere in input 
             'RX sulla porta seriale
