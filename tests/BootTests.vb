@@ -149,6 +149,7 @@ Public Class BootTests
         ' The verify after the update compares the whole CPU memory, the data memory kept included.
         Dim result = S.Until("Update succesfully finished.", "Update operation failed.")
         Assert.Equal(If(difference = "", "Update succesfully finished.", "Update operation failed."), result)
+        Assert.Equal("True", S.Ui.Read(Main, "TSB_Backup.Enabled"))
         Assert.Equal(difference, String.Join("|", S.Said.Where(Function(m) m.Contains(" is different: "))))
         Assert.Equal(CByte(If(program, 2, 1)), S.Device.Flash(&HF09))
         Assert.Equal(CByte(If(program, 7 * 5 + 2, 7 * 5 + 1)), S.Device.Flash(5))

@@ -88,6 +88,16 @@ Public Class CommunicatorTests
         Assert.True(ToolDomain.Until(Function() S.Slave.Registers(261) = 2500 AndAlso S.Slave.Registers(269) = 950))
         Assert.True(ToolDomain.Until(Function() S.Ui.Read(Soglie, "BarraComandi.OverflowButton.DropDown.Visible") = "False"))
         Assert.True(ToolDomain.Until(Function() Read(Soglie, 0) = "2500"))
+        ' A value beyond its register's range, its cell left with a click on another, is left out of the next WRITE; polling goes on.
+        Dim kept = S.Slave.Registers(262)
+        Assert.True(S.Ui.Type(Soglie, "DGrid_Registers", "Register_ProgVal", 1, "70000"))
+        S.Ui.Mouse(Soglie, "DGrid_Registers")
+        Assert.True(ToolDomain.Until(Function() S.Ui.Read(Soglie, "DGrid_Registers.IsCurrentCellInEditMode") = "False"))
+        S.Ui.Mouse(Soglie, "BarraComandi.OverflowButton")
+        S.Ui.Mouse(Soglie, "Button_Write")
+        S.Slave.Registers(261) = 2000
+        Assert.True(ToolDomain.Until(Function() Read(Soglie, 0) = "2000"))
+        Assert.Equal(kept, S.Slave.Registers(262))
         S.Slave.Registers(261) = 2000
         S.Slave.Registers(269) = 900
     End Sub

@@ -187,6 +187,11 @@ Public Class MemoryControlTests
     <Fact>
     Public Sub A_flash_read_is_shown_and_dumped_and_verify_tells_a_changed_device()
         Assert.Contains("Serial Number = " & vbTab & vbTab & "74565", Ui.Read(Memory, "RichTextBox_DeviceInfo.Text"))
+        ' An address pasted with a letter that is no hex digit keeps the window relative.
+        Tab("FLASH")
+        Ui.Write(Memory, "RadioButton_FLASH_WindowRelAddress.Checked", True)
+        Range("FLASH", "007000", "0070G0")
+        Assert.Equal("False", Ui.Read(Memory, "RadioButton_FLASH_WindowAbsAddress.Checked"))
         Range("FLASH", "007000", "00701F")
         Ui.Click(Memory, "Button_FLASH_RangeRead")
         Assert.True(ToolDomain.Until(Function() Window("FLASH").StartsWith("007000 49 54 30 30 31 45"), 30))

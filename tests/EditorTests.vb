@@ -156,6 +156,11 @@ Public Class EditorTests
         Assert.True(OpenDialog("AppButton_SMS_1", "Dialog_SetSMS"))
         Assert.Equal("IT001E12345678", Ui.Read("Dialog_SetSMS", "Label_POD.Text"))
         Assert.Equal("IN1 ? OUT # POD IT001E12345678/", Ui.Read("Dialog_SetSMS", "RichTextBox_SMS.Text"))
+        ' Longer than its 140-byte area once its terminator is added: refused, the dialog stays.
+        Ui.Write("Dialog_SetSMS", "RichTextBox_SMS.Text", "ALLARME ? # IT001E12345678 ".PadRight(150, "X"c))
+        Ui.Click("Dialog_SetSMS", "OK_Button")
+        Assert.Contains("supera la lunghezza", Session.Tool.Answer(seconds:=15))
+        Assert.True(Ui.IsOpen("Dialog_SetSMS"))
         Ui.Write("Dialog_SetSMS", "RichTextBox_SMS.Text", "ALLARME ? # IT001E12345678")
         Ui.Click("Dialog_SetSMS", "OK_Button")
         Assert.True(ToolDomain.Until(Function() Not Ui.IsOpen("Dialog_SetSMS")))
