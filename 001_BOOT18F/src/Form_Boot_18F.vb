@@ -3,7 +3,7 @@ Imports Skinner
 Partial Public Class Form_Boot_18F
     Inherits System.Windows.Forms.Form
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Form_Boot_18F_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         '----------------------------------------------------------------
         '         Load   Load   Load   Load   Load   Load   Load        
         '----------------------------------------------------------------

@@ -1,6 +1,6 @@
 Public Class Form_SceltaUpdate
 
-    Private Sub Form_SceltaAzione_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Form_SceltaUpdate_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         RB_ProgMem_DataMem_I2C.Enabled = True
         RB_ProgMem.Enabled = True

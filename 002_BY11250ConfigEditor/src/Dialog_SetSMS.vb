@@ -26,7 +26,7 @@ Public Class Dialog_SetSMS
         Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.Close()
     End Sub
-    Private Sub Dialog_SetOutput_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub Dialog_SetSMS_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Call SetControls()
     End Sub
     Private Sub SetControls()

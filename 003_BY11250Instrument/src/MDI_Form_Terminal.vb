@@ -104,7 +104,7 @@ Public Class MDI_Form_Terminal
     ' ------------------------------------------------------------------------------
     Public Const K_MemoryControl_Presente = False
 
-    Private Sub Form_Terminal_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+    Private Sub MDI_Form_Terminal_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         Me.DoubleBuffered = True
         Me.Text = My.Application.Info.Title & " - " & My.Application.Info.Version.ToString
         '
@@ -122,14 +122,14 @@ Public Class MDI_Form_Terminal
         Disponi_Tutto_User()
     End Sub
     
-    Private Sub Form_Fast_Terminal_Resize(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Resize
+    Private Sub MDI_Form_Terminal_Resize(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Resize
         '
         ' GESTIONE RIDIMENSIONE DELLA FINESTRA A RUNTIME
         '
         Resize_Controlli_Utente()
     End Sub
     
-    Private Sub Form_Fast_Terminal_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles MyBase.FormClosed
+    Private Sub MDI_Form_Terminal_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles MyBase.FormClosed
         '
         ' STESURA DEL FILE DI CONFIGURAZIONE AL MOMENTO DEL PROGRAM TERMINATION
         '

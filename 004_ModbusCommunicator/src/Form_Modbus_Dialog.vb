@@ -203,7 +203,7 @@ Partial Public Class Form_Modbus_Dialog
 
     End Sub
 
-    Private Sub Form_Fast_Terminal_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub Form_Modbus_Dialog_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
 
         Resize_Controlli_Utente()
 
@@ -241,7 +241,7 @@ Partial Public Class Form_Modbus_Dialog
         MyBase.WndProc(m)
     End Sub
 
-    Private Sub Form_Terminal_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub Form_Modbus_Dialog_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Me.Cursor = Cursors.WaitCursor
 
         'Memorizzazione delle variabili modificate per ritrovarle al prossimo lancio del programma
@@ -266,7 +266,7 @@ Partial Public Class Form_Modbus_Dialog
 
     End Sub
 
-    Private Sub Form_Fast_Terminal_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub Form_Modbus_Dialog_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         Me.Dispose()
     End Sub
 

@@ -31,7 +31,7 @@ Public Class MDI_SetupMDB
     '-----------------------------------------------------------------------------------
 #Region " SETUP_EVENT "
 
-    Private Sub Form_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub MDI_SetupMDB_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If Not (Setup_Form()) Then Exit Sub
 
     End Sub

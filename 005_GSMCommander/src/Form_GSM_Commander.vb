@@ -93,7 +93,7 @@ Public Class Form_GSM_Commander
 
 #End Region
 
-    Private Sub Form_Analog_1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Form_GSM_Commander_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Text = My.Application.Info.Title & " - " & My.Application.Info.Version.ToString
 
         'Apertura sub-esecutivo Form frontale di Controllo e Visualizzazione terminale
@@ -115,7 +115,7 @@ Public Class Form_GSM_Commander
 
     End Sub
 
-    Private Sub Form_Fast_Terminal_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub Form_GSM_Commander_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         'Ridimensionamento e ricollocazione grafica dei controlli utente interni al MAIN FORM
         Resize_Controlli_Utente()
     End Sub
@@ -124,7 +124,7 @@ Public Class Form_GSM_Commander
     ''' Settings are saved before End because End stops the process at once. End is also what stops
     ''' the DoEvents loops, which would otherwise keep running with the form gone.
     ''' </summary>
-    Private Sub Form_Fast_Terminal_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub Form_GSM_Commander_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         'SALVA IN CARICO I SETTAGGI EFFETTUATI SUL MODULO TERMINAL VT-100
         My.Settings.PortaCOM = CommPort
         My.Settings.Bitrate = Bitrate

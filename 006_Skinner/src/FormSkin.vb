@@ -67,7 +67,7 @@ Public Class FormSkin
         PictureBox_Close.Image = My.Resources.CloseUp1
     End Sub
 
-    Private Sub UserControl1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FormSkin_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Needs a parent Form from here on. The standard border is removed because this control
         ' draws the caption bar.
         Me.ParentForm.FormBorderStyle = Windows.Forms.FormBorderStyle.None

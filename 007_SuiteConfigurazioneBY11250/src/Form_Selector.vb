@@ -14,12 +14,12 @@ Public Class Form_Selector
 
 #Region "Form_Load & Resize & FormClosed"
 
-    Private Sub Form_Terminal_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub Form_Selector_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         CreaControlliUser()
         Disponi_Tutto_User()
     End Sub
 
-    Private Sub Form_Fast_Terminal_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub Form_Selector_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
         Resize_Controlli_Utente()
     End Sub
     
@@ -27,7 +27,7 @@ Public Class Form_Selector
     ''' End stops the whole application at once, so saving settings and stopping the tracked process
     ''' have to come before it; nothing placed after End runs.
     ''' </summary>
-    Private Sub Form_Fast_Terminal_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub Form_Selector_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         
         'Salvataggio delle impostazioni dell' utente
         User_Savesettings()
