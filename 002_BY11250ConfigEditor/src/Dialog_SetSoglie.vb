@@ -1272,11 +1272,11 @@ Public Class Dialog_SetSoglie
     ''' The graph form shows while the pointer is over the label and closes when it leaves. As a
     ''' default instance it is created again on the next Show after Close.
     ''' </summary>
-    Private Sub Label1_MouseEnter(sender As Object, e As System.EventArgs) Handles Label_ShowGrafico.MouseEnter
+    Private Sub Label_ShowGrafico_MouseEnter(sender As Object, e As System.EventArgs) Handles Label_ShowGrafico.MouseEnter
         Form_PicSoglie.Show()
     End Sub
 
-    Private Sub Label1_MouseLeave(sender As Object, e As System.EventArgs) Handles Label_ShowGrafico.MouseLeave
+    Private Sub Label_ShowGrafico_MouseLeave(sender As Object, e As System.EventArgs) Handles Label_ShowGrafico.MouseLeave
         Form_PicSoglie.Close()
     End Sub
 End Class

@@ -47,7 +47,7 @@ Public Class Form_Selector
 #End Region
 
 #Region "Button Handlers"
-    Private Sub BTN_Genset_Open_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BTN_GSM_Config.Click
+    Private Sub BTN_GSM_Config_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BTN_GSM_Config.Click
 
         ' The form stays hidden for the whole wait, so no other tool can be launched from here
         ' while one is open.
