@@ -249,17 +249,15 @@ Public Class GTabControl
                 Dim rctBtn As New Rectangle(New Point(rct.X + rct.Width - m_coordbmp.X, m_coordbmp.Y), New Size(m_bmpw, m_bmph))
                 'Se siamo all'interno del rettangolo vuol dire che stiamo sfiorando col mouse la X
                 If TabPages.Count > 1 AndAlso f_chiusuraschede Then 'Se TabPages.Count <= 1 la x non può essere visualizzata.
-                    If rctBtn.Contains(e.Location) Then
-                        ' Paints straight onto the control outside the paint cycle. The next
-                        ' repaint redraws the header through Ridisegna.
-                        Using grx As Graphics = Me.CreateGraphics
+                    ' Paints straight onto the control outside the paint cycle. The next repaint
+                    ' redraws the header through Ridisegna.
+                    Using grx As Graphics = Me.CreateGraphics
+                        If rctBtn.Contains(e.Location) Then
                             grx.DrawImage(m_bmpmover, New Point(rct.X + rct.Width - m_coordbmp.X, m_coordbmp.Y))
-                        End Using
-                    Else
-                        Using grx As Graphics = Me.CreateGraphics
+                        Else
                             grx.DrawImage(m_bmpfocuson, New Point(rct.X + rct.Width - m_coordbmp.X, m_coordbmp.Y))
-                        End Using
-                    End If
+                        End If
+                    End Using
                 End If
             End If
         Catch ex As Exception
