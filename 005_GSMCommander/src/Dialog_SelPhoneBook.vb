@@ -12,9 +12,8 @@ Public Class Dialog_SelPhoneBook
     End Sub
 
     Private Sub Cancel_Button_Click(sender As Object, e As EventArgs) Handles Cancel_Button.Click
-        ' Undoes the live writes made by the CheckedChanged handlers. Pressing Escape also arrives
-        ' here through CancelButton.
-        SelectedPhoneBook_Storage = OldSelectedPhoneBook_Storage
+        ' Pressing Escape also arrives here through CancelButton. FormClosing undoes the live
+        ' writes made by the CheckedChanged handlers.
         Me.DialogResult = Windows.Forms.DialogResult.Cancel
         Me.Close()
     End Sub
