@@ -45,6 +45,14 @@ Public Class BootFormatTests
         Assert.Equal(12345L, BOOT_18F.Funzioni_HEX.ReadDECValue_Filememory(memory, "200000", "4", True))
     End Sub
 
+    <Fact>
+    Public Sub Greying_an_image_keeps_its_black_pixels()
+        Dim image As New Drawing.Bitmap(1, 1)
+        image.SetPixel(0, 0, Drawing.Color.Black)
+        Dim grey = GetType(BOOT_18F.Funzioni_HEX).Assembly.GetType("BOOT_18F.Funzioni_Grafiche").GetMethod("ScalaDiGrigi").Invoke(Nothing, {image})
+        Assert.Equal(Drawing.Color.Black.ToArgb(), CType(grey, Drawing.Bitmap).GetPixel(0, 0).ToArgb())
+    End Sub
+
 End Class
 
 End Namespace

@@ -193,6 +193,12 @@ Public Class MemoryControlTests
         Range("FLASH", "007000", "0070G0")
         Assert.Equal("False", Ui.Read(Memory, "RadioButton_FLASH_WindowAbsAddress.Checked"))
         Range("FLASH", "007000", "00701F")
+        ' Data without addresses, taken while an address box is empty, is shown as it is.
+        Ui.Write(Memory, "TextBox_FLASH_StartAddress.Text", "")
+        Ui.Write(Memory, "RichTextBox_FLASH_InputOutput.Text", "49 54")
+        Ui.Click(Memory, "Button_FLASH_FromInput")
+        Assert.Equal("49 54", Window("FLASH"))
+        Range("FLASH", "007000", "00701F")
         Ui.Click(Memory, "Button_FLASH_RangeRead")
         Assert.True(ToolDomain.Until(Function() Window("FLASH").StartsWith("007000 49 54 30 30 31 45"), 30))
         Dim dump = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(MemoryControlTests).Assembly.Location), "OUTS", "FLASH_Temp_Block.txt")
@@ -224,6 +230,18 @@ Public Class MemoryControlTests
         Assert.Equal("Memory Range Written OK !", Session.Answer())
         Assert.All(Enumerable.Range(&H7040, 64), Sub(a) Assert.Equal(CByte(&H5A), Device.Flash(a)))
         Assert.Equal(CByte(&H49), Device.Flash(&H7000))
+        ' A PIC18F4520 (ID 132, as connecting to one loads it) writes its 64-byte erase block in two
+        ' 32-byte chunks: the second keeps its own bytes.
+        Ui.CallShared(ConfiguratorSession.Main, "List_CPU", "Set_CPU", "132")
+        Ui.CallShared(ConfiguratorSession.Main, "M_Modo_Configuratore", "Setup_CPU_Spec")
+        Device.Flash(&H7070) = &H12
+        Ui.Write(Memory, "RichTextBox_FLASH_Device.Text", Window("FLASH").Split(CChar(vbLf))(0).Replace(" 5A", " 77"))
+        Auto("FLASH")
+        Ui.Click(Memory, "Button_FLASH_RangeWrite")
+        Assert.Equal("Memory Range Written OK !", Session.Answer())
+        Ui.CallShared(ConfiguratorSession.Main, "List_CPU", "Set_CPU", "674")
+        Ui.CallShared(ConfiguratorSession.Main, "M_Modo_Configuratore", "Setup_CPU_Spec")
+        Assert.Equal(New Byte() {&H77, &H5A, &H12}, {Device.Flash(&H7040), Device.Flash(&H7050), Device.Flash(&H7070)})
     End Sub
 
     <Fact>

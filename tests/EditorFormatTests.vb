@@ -74,8 +74,8 @@ Public Class EditorFormatTests
 
     <Fact>
     Public Sub An_ICO_text_file_opens_into_the_program_memory()
-        Assert.Equal("True", Ui.Call(Main, "Apri_Immagine", Session.File("testo.inc", "; REL_ICO" & vbCrLf & "DB .65, 0x42, ""CD"" ; testo" & vbCrLf)))
-        Assert.Equal(New Byte() {65, 66, 67, 68, &HFF}, CType(Ui.CallShared(Main, "M_Modo_Editor", "ReadRangeFileMem", 0UI, 4UI, "FLASH"), Byte()))
+        Assert.Equal("True", Ui.Call(Main, "Apri_Immagine", Session.File("testo.inc", "; REL_ICO" & vbCrLf & "DB .65, 0x42, ""CD"", B5, B'10000001 ; testo" & vbCrLf)))
+        Assert.Equal(New Byte() {65, 66, 67, 68, &HB5, &H81, &HFF}, CType(Ui.CallShared(Main, "M_Modo_Editor", "ReadRangeFileMem", 0UI, 6UI, "FLASH"), Byte()))
     End Sub
 
 End Class

@@ -65,6 +65,10 @@ Public Class InstrumentTests
         Assert.True(ToolDomain.Until(Function() shown("LB_POT_ATTIVA") = "2100"))
         Assert.True(ToolDomain.Until(Function() Back("LB_STATO_W_NORMALE") = "Yellow"))
         S.Slave.Registers(543) = 1500
+        ' A capacitive load: the reactive power's high word carries the sign.
+        S.Slave.Registers(544) = &HFFFF : S.Slave.Registers(545) = &HFED4
+        Assert.True(ToolDomain.Until(Function() shown("LB_POT_REATTIVA") = "-300"))
+        S.Slave.Registers(544) = 0 : S.Slave.Registers(545) = 300
         ' Each high byte is the register divided by 256, the remainder dropped: model 2, version 160.
         S.Slave.Registers(516) = &H2A0
         Assert.True(ToolDomain.Until(Function() shown("LB_FW_VERSION") = "02-160-02_03.06.2024"), shown("LB_FW_VERSION"))

@@ -67,6 +67,16 @@ Public Class MasterModbusTests
         Assert.Null(Master.MDBReadArray)
     End Sub
 
+    <Fact>
+    Public Sub Each_timer_keeps_its_own_interval_and_expiry()
+        Dim quick As New BY11250_Instrument.MyTimer1 With {.IntervalValue = 50}
+        Dim slow As New BY11250_Instrument.MyTimer1 With {.IntervalValue = 5000}
+        slow.RestartTimer()
+        quick.RestartTimer()
+        Assert.True(ToolDomain.Until(Function() quick.ElapsedFlag, 2))
+        Assert.False(slow.ElapsedFlag)
+    End Sub
+
 End Class
 
 ''' <summary>The register-definition reader both Modbus tools load their tables with.</summary>

@@ -112,9 +112,9 @@ Module Funzioni_Grafiche
 
         ' Plain average of the three channels, e.g. (90+120+150)/3 = 120.
         Grigio = CInt((Rosso + Verde + Blu) / 3)
-        ' Black or fully transparent pixels are returned as a Color with all components 0, i.e.
+        ' Fully transparent pixels are returned as a Color with all components 0, i.e.
         ' transparent black.
-        If (Grigio > 0 And Alpha > 0) Then
+        If (Alpha > 0) Then
             Colore = Color.FromArgb(Alpha, Grigio, Grigio, Grigio)
         End If
         Return Colore

@@ -605,9 +605,8 @@ Module Funzioni_Device
             'solo supporto para conversion 1 byte a la vez haziendo llamado recursivo de misma funcion por numero de byte representado
             valueArray(Numerobyte) = valueArray(Numerobyte).Trim
 
-            ' This test runs before the hex cases, so a bare hex item starting with B, such as B5,
-            ' is read as binary.
-            If UCase(Mid(valueArray(Numerobyte), 1, 1)) = "B" Then 'BINARY NOTATION
+            ' A B followed by a hex digit, such as B5, is a bare hex item, not binary.
+            If valueArray(Numerobyte) Like "[Bb][!0-9A-Fa-f]*" Then 'BINARY NOTATION
 
                 valueArray(Numerobyte) = Mid(valueArray(Numerobyte), 2, 9)
                 ' Bits come from characters 3–10 of the item, most significant first, so one

@@ -1114,7 +1114,7 @@ Uscita_Senza_Fine:
                 For j = 0 To Val(CPU_Spec.WriteBlock) - 1
 
                     ' Indirizzo che interessa
-                    h = CUInt(j * x)
+                    h = CUInt(j + (x - 1) * Val(CPU_Spec.WriteBlock))
 
                     ' Se tra gli indirizzi da scrivere
                     If (wA >= wO And wA <= wE) Then

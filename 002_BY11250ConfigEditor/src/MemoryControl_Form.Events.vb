@@ -354,14 +354,14 @@ Partial Public Class MemoryControl_Form
 
             If (Len(entry(0)) = 2) Then 'formato secondario
 
-                ' When absolute addressing is not selected, secondary-format data reaches the
-                ' device view unchanged.
-                If (RadioButton_FLASH_WindowAbsAddress.Checked = True) Then
+                ' When absolute addressing is not selected, or an address box is empty,
+                ' secondary-format data reaches the device view unchanged.
+                If (RadioButton_FLASH_WindowAbsAddress.Checked = True) And TextBox_FLASH_StartAddress.Text <> "" And TextBox_FLASH_EndAddress.Text <> "" Then
 
                     Dim range As String = ""
 
                     ' Both address boxes must hold hex text here, because CUInt raises an
-                    ' exception on an empty or non-hex string.
+                    ' exception on a non-hex string.
                     Dim startA As UInt32 = CUInt("&H" & TextBox_FLASH_StartAddress.Text) 'serve per controllare che gli indirizzi inseriti siano dentro il range assoluto address
                     Dim endA As UInt32 = CUInt("&H" & TextBox_FLASH_EndAddress.Text) 'serve per controllare che gli indirizzi inseriti siano dentro il range assoluto address
 
@@ -453,12 +453,12 @@ Partial Public Class MemoryControl_Form
 
             If (Len(entry(0)) = 2) Then 'formato secondario
 
-                If (RadioButton_EEPROM_WindowAbsAddress.Checked = True) Then
+                If (RadioButton_EEPROM_WindowAbsAddress.Checked = True) And TextBox_EEPROM_StartAddress.Text <> "" And TextBox_EEPROM_EndAddress.Text <> "" Then
 
                     Dim range As String = ""
 
-                    ' Both boxes must hold hex text, since CUInt raises an exception on an empty
-                    ' value.
+                    ' Both boxes must hold hex text, since CUInt raises an exception on any
+                    ' other text.
                     Dim startA As UInt32 = CUInt("&H" & TextBox_EEPROM_StartAddress.Text)
                     Dim endA As UInt32 = CUInt("&H" & TextBox_EEPROM_EndAddress.Text)
 
@@ -535,12 +535,12 @@ Partial Public Class MemoryControl_Form
 
             If (Len(entry(0)) = 2) Then 'formato secondario
 
-                If (RadioButton_I2CEE_WindowAbsAddress.Checked = True) Then
+                If (RadioButton_I2CEE_WindowAbsAddress.Checked = True) And TextBox_I2CEE_StartAddress.Text <> "" And TextBox_I2CEE_EndAddress.Text <> "" Then
 
                     Dim range As String = ""
 
-                    ' Both boxes must hold hex text, since CUInt raises an exception on an empty
-                    ' value.
+                    ' Both boxes must hold hex text, since CUInt raises an exception on any
+                    ' other text.
                     Dim startA As UInt32 = CUInt("&H" & TextBox_I2CEE_StartAddress.Text)
                     Dim endA As UInt32 = CUInt("&H" & TextBox_I2CEE_EndAddress.Text)
 
@@ -617,12 +617,12 @@ Partial Public Class MemoryControl_Form
 
             If (Len(entry(0)) = 2) Then 'formato secondario
 
-                If (RadioButton_I2CFRAM_WindowAbsAddress.Checked = True) Then
+                If (RadioButton_I2CFRAM_WindowAbsAddress.Checked = True) And TextBox_I2CFRAM_StartAddress.Text <> "" And TextBox_I2CFRAM_EndAddress.Text <> "" Then
 
                     Dim range As String = ""
 
-                    ' Both boxes must hold hex text, since CUInt raises an exception on an empty
-                    ' value.
+                    ' Both boxes must hold hex text, since CUInt raises an exception on any
+                    ' other text.
                     Dim startA As UInt32 = CUInt("&H" & TextBox_I2CFRAM_StartAddress.Text)
                     Dim endA As UInt32 = CUInt("&H" & TextBox_I2CFRAM_EndAddress.Text)
 

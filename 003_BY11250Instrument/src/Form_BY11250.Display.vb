@@ -90,12 +90,12 @@ Partial Public Class Form_BY11250
                         If (Registri(I).Valore And &H4) <> 0 Then F_Abilita_Q = True Else F_Abilita_Q = False
                         If (Registri(I).Valore And &H8) <> 0 Then F_Abilita_PF = True Else F_Abilita_PF = False
                     Case K_Addr_PotAttiva
-                        ' CInt raises OverflowException once the shifted high word exceeds
-                        ' Int32.MaxValue, that is, for a high word of 32768 or more.
-                        Pot_Attiva = CInt(Registri(I).Valore * 65536.0R)
+                        ' The high word is shifted into the sign bit, so a high word of 32768 or
+                        ' more gives a negative (two's complement) power.
+                        Pot_Attiva = Registri(I).Valore << 16
                         Pot_Attiva = Pot_Attiva + Registri(I + 1).Valore
                     Case K_Addr_PotReattiva
-                        Pot_Reattiva = CInt(Registri(I).Valore * 65536.0R)
+                        Pot_Reattiva = Registri(I).Valore << 16
                         Pot_Reattiva = Pot_Reattiva + Registri(I + 1).Valore
                     Case K_Addr_PotApparente
                     Case K_Addr_PowerFactor

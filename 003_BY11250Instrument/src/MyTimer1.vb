@@ -5,9 +5,9 @@ Public Class MyTimer1
     Inherits System.Timers.Timer
 
     ''' <summary> Flag Elapsed event expired (start to false; set to true after Elapsed event).</summary>
-    Private Shared _ElapsedFlag As Boolean = False
+    Private _ElapsedFlag As Boolean = False
     ''' <summary> Timer interval value (milliseconds). </summary>
-    Private Shared _IntervalValue As Integer = 50
+    Private _IntervalValue As Integer = 50
     ''' <summary> Time (UTC, so a clock set back an hour does not matter) of the latest restart of this instance. </summary>
     Private _RunStart As DateTime = DateTime.MinValue
 
@@ -37,7 +37,7 @@ Public Class MyTimer1
         ' Stop the timer from running more times.
         source.Stop()
         ' Set a flag to indicate timer has fired
-        _ElapsedFlag = True
+        DirectCast(source, MyTimer1)._ElapsedFlag = True
 
     End Sub
 
@@ -50,9 +50,7 @@ Public Class MyTimer1
          System.ComponentModel.Description("Elapsed flag indicator")> _
    ReadOnly Property ElapsedFlag() As Boolean
         Get
-            ' The flag is shared. Any instance firing sets it for all, and any restart clears it
-            ' for all.
-            Return MyTimer1._ElapsedFlag
+            Return _ElapsedFlag
         End Get
     End Property
 
@@ -66,15 +64,14 @@ Public Class MyTimer1
          System.ComponentModel.DefaultValue(GetType(System.Int32), "50")> _
    Property IntervalValue() As Integer
         Get
-            Return MyTimer1._IntervalValue
+            Return _IntervalValue
         End Get
         Set(ByVal value As Integer)
             ' Values below one are ignored and the previous value is kept.
             If value > 0 Then
-                ' Shared by every instance, and the running timer is not changed. Setting 200
-                ' while a 50 ms run is active still fires at 50 ms. The new value applies only at
-                ' the next restart.
-                MyTimer1._IntervalValue = value
+                ' The running timer is not changed. Setting 200 while a 50 ms run is active still
+                ' fires at 50 ms. The new value applies only at the next restart.
+                _IntervalValue = value
             End If
         End Set
     End Property
@@ -89,8 +86,8 @@ Public Class MyTimer1
         Me.Stop()                      ' stop timer
         _RunStart = DateTime.UtcNow
         ' Cleared before Start so the flag only reports this run's expiry.
-        MyTimer1._ElapsedFlag = False  ' set flag value to false
-        Me.Interval = MyTimer1._IntervalValue ' Set millisecond count.
+        _ElapsedFlag = False  ' set flag value to false
+        Me.Interval = _IntervalValue ' Set millisecond count.
         Me.Start()                     ' start timer
     End Sub
 

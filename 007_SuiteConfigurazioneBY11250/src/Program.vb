@@ -31,7 +31,8 @@ Friend Class Program
             Dim prod() As Process = Process.GetProcessesByName(processname)
             ' Zero or several matches leave everything untouched.
             If prod.Length = 1 Then
-                ' Releases only this object's handle; the program keeps running.
+                ' Ends the program, then releases this object's handle.
+                prod(0).Kill()
                 prod(0).Dispose()
             End If
         Catch ex As Exception
